@@ -1,0 +1,209 @@
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using BeldeRex.Lan.Events;
+using System;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+
+namespace BeldeRex.Lan
+{
+
+/// <summary>
+/// Accepts one connection at a time on a background thread and reads a single chunk from each.
+/// </summary>
+public sealed class TCPServer
+{
+
+    public delegate void ServerGestoptEventHandler(object sender, EventArgs e);
+
+    public delegate void DataOntvangenEventHandler(object sender, InformatieOntvangenEventArgs e);
+
+    private TcpListener _listener;
+
+    private TcpClient _client;
+
+    private IPAddress _lokaalAdres;
+
+    private int _poort;
+
+    private bool _actief;
+
+    private Thread _l;
+
+    public event DataOntvangenEventHandler DataOntvangen;
+
+    public event ServerGestoptEventHandler ServerGestopt;
+
+    public TCPServer(IPAddress lokaalAdres, int poort) : base()
+    {
+        // This lookup is overwritten on the next line; it only throws if the host has no
+        // addresses.
+        _lokaalAdres = Dns.GetHostAddresses(Dns.GetHostName())[0];
+        _lokaalAdres = lokaalAdres;
+        _poort = poort;
+    }
+
+    /// <summary>
+    /// Binds to the first address DNS returns, which may be IPv6.
+    /// </summary>
+    public TCPServer(int poort) : this(Dns.GetHostAddresses(Dns.GetHostName())[0], poort)
+    {
+    }
+
+    public static IPAddress MijnIP()
+    {
+        IPAddress[] localIPs;
+        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
+        return localIPs[0];
+    }
+
+    public static IPAddress[] MijnLokaleAdressen()
+    {
+        IPAddress[] localIPs;
+        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
+        int j;
+        // Starts empty so a host with no IPv4 address yields a zero-length array.
+        IPAddress[] IPs = new IPAddress[0];
+        {
+            var withBlock = localIPs;
+            var enumerator = withBlock.GetEnumerator();
+            {
+                j = 0;
+                while (enumerator.MoveNext())
+                {
+                    IPAddress ip = (IPAddress)enumerator.Current;
+                    if (ip.AddressFamily == AddressFamily.InterNetwork)
+                    {
+                        // Grows by one per match; with three IPv4 addresses the array is resized
+                        // three times.
+                        Array.Resize(ref IPs, j + 1);
+                        IPs[j] = ip;
+                        j += 1;
+                    }
+                }
+            }
+        }
+        return IPs;
+    }
+
+    public static string MijnIPString()
+    {
+        IPAddress[] localIPs;
+        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
+        return localIPs[0].ToString();
+    }
+
+    public static string[] MijnIPStringArray()
+    {
+        int i;
+        IPAddress[] localIPs;
+        localIPs = MijnLokaleAdressen();
+        // With no IPv4 address the result is one empty string, not an empty array.
+        var Ips = new string[] { "" };
+        int loopTo = localIPs.Length - 1;
+        for (i = 0; i <= loopTo; i++)
+        {
+            Array.Resize(ref Ips, i + 1);
+            Ips[i] = localIPs[i].ToString();
+        }
+        return Ips;
+    }
+
+    /// <summary> Start de TCP server. </summary>
+    public void Start()
+    {
+        _actief = true;
+        _l = new Thread(StartLuister);
+        _l.Start();
+    }
+
+    /// <summary> Stopt de luisteren </summary>
+    public void Stop()
+    {
+        _actief = false;
+        // Thread.Abort ends the thread even while it blocks in AcceptTcpClient.
+        _l.Abort();
+        try
+        {
+            _listener.Stop();
+            // Throws if no client was ever accepted; the catch then just clears the thread
+            // reference.
+            _client.Close();
+        }
+        catch (Exception ex)
+        {
+            ProjectData.SetProjectError(ex);
+            Exception e = ex;
+            _l = null;
+            ProjectData.ClearProjectError();
+        }
+        finally
+        {
+            // Raised here and possibly also by the listening thread's finally block, so handlers
+            // can run twice.
+            if (ServerGestopt != null)
+                ServerGestopt(this, new EventArgs());
+        }
+    }
+
+    /// <summary> Geeft weer of de TCP server ingeschakel is. </summary>
+    public bool IsActief
+    {
+        get
+        {
+            return _actief;
+        }
+    }
+
+    /// <summary>
+    /// Runs on the thread made by Start; events are raised on this thread, not the caller's.
+    /// </summary>
+    protected void StartLuister()
+    {
+        _listener = new TcpListener(_lokaalAdres, _poort);
+        try
+        {
+            try
+            {
+                _listener.Start();
+                while (_actief)
+                {
+                    _client = _listener.AcceptTcpClient();
+                    NetworkStream stream = _client.GetStream();
+                    // One byte larger than the read size, so the last byte always stays zero.
+                    byte[] aBytes = new byte[_client.ReceiveBufferSize + 1];
+                    if (_client.Connected)
+                    {
+                        // One Read call: longer or split messages are cut off, and unused buffer
+                        // bytes remain zeros.
+                        stream.Read(aBytes, 0, _client.ReceiveBufferSize);
+                        // Decodes the whole buffer, so the text ends in NUL characters after the
+                        // received bytes.
+                        string incomming = Encoding.ASCII.GetString(aBytes);
+                        if (DataOntvangen != null)
+                            DataOntvangen(this, new InformatieOntvangenEventArgs(incomming, aBytes));
+
+                        _client.Close();
+                    }
+                }
+
+                _listener.Stop();
+            }
+            catch (SocketException ex)
+            {
+                ProjectData.SetProjectError(ex);
+                SocketException ea = ex;
+                ProjectData.ClearProjectError();
+            }
+        }
+        finally
+        {
+            _actief = false;
+            if (ServerGestopt != null)
+                ServerGestopt(this, new EventArgs());
+        }
+    }
+}
+}
