@@ -186,7 +186,7 @@ namespace BeldeRex.MLI
 						}
 						// Splits at the first ';' only, so the text itself may contain ';'; keys
 						// are stored lower-case to match Value's lookup.
-						skv = tmpS.Split(Convert.ToChar(";"), 2);
+						skv = tmpS.Split(new char[] { Convert.ToChar(";") }, 2);
 						keys.Add(skv[0].ToLower());
 						texts.Add(skv[1]);
 					}
