@@ -463,9 +463,9 @@ namespace BeldeRex.Controls
                 string[] folders = System.IO.Directory.GetDirectories(path);
                 foreach (string folder in folders)
                 {
-                    // Strips the parent path, so path must end in a backslash or the names keep a
-                    // leading separator.
-                    lv.Items.Add(folder.Substring(path.Length, folder.Length - path.Length), 0);
+                    // Keeps the name only; under Mono the returned path joins it with '/' even
+                    // when path ends in a backslash.
+                    lv.Items.Add(System.IO.Path.GetFileName(folder), 0);
                 }
             }
             catch (Exception ex)
@@ -489,7 +489,7 @@ namespace BeldeRex.Controls
                         _icons.Images.Add(Imager.IconTools.GetDefaultIcon(file, Imager.IconTools.IconSize.SmallIcon));
                     }
                     // Each file points to the icon just added for it, the last image in the list.
-                    lv.Items.Add(file.Substring(path.Length, file.Length - path.Length), _icons.Images.Count - 1);
+                    lv.Items.Add(System.IO.Path.GetFileName(file), _icons.Images.Count - 1);
                 }
             }
             catch (Exception ex)
