@@ -12,10 +12,11 @@ Public Class MSNMuziekInfo
         "FindWindowA" (ByVal lpClassName As String, _
         ByVal lpWindowName As String) As Int32
 
+    ' The class and window names go in only, as plain ANSI strings; a null window name matches any.
     Private Declare Function FindWindowEx Lib "user32" Alias _
         "FindWindowExA" (ByVal hWnd1 As Int32, _
-            ByVal hWnd2 As Int32, ByVal lpsz1 As String, _
-            ByVal lpsz2 As String) As Int32
+            ByVal hWnd2 As Int32, <MarshalAs(UnmanagedType.LPStr)> ByVal lpsz1 As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpsz2 As String) As Int32
 
     Private Structure COPYDATASTRUCT
         Public dwData As Int32

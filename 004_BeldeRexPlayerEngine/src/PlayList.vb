@@ -172,7 +172,7 @@ Public Class PlayList
                         Dim tit2 As String
                         ' "C:\Muziek\a.b.mp3" becomes "a.b.mp3", then "a", because the cut is at
                         ' the first dot.
-                        tit2 = Right(_bestanden.Item(i), _bestanden.Item(i).Length - _bestanden.Item(i).LastIndexOf("\") - 1)
+                        tit2 = Right(_bestanden.Item(i), _bestanden.Item(i).Length - _bestanden.Item(i).LastIndexOfAny({"\"c, "/"c}) - 1)
                         tit2 = Left(tit2, tit2.IndexOf("."))
                         tit = tit2
                     End If
@@ -200,7 +200,7 @@ Public Class PlayList
                 If _mp3.Filename = SelectieWaarde AndAlso Gebruik Then _liItem.Font = New Font(_liItem.Font, FontStyle.Bold)
             Catch ex As Exception
                 Dim tit2 As String
-                tit2 = Right(_bestanden.Item(i), _bestanden.Item(i).Length - _bestanden.Item(i).LastIndexOf("\") - 1)
+                tit2 = Right(_bestanden.Item(i), _bestanden.Item(i).Length - _bestanden.Item(i).LastIndexOfAny({"\"c, "/"c}) - 1)
                 tit2 = Left(tit2, tit2.IndexOf("."))
                 _liItem.Text = tit2
                 ' Fallback rows always get exactly two "n/a" columns, whatever the column options

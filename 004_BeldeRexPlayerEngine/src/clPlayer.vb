@@ -121,9 +121,10 @@ Public Class clPlayer
             ' rejected or fails to open.
             Me.plst.Gebruik = playlist
 
-            ' Only drive-letter paths such as "C:\a.mp3" are opened. Anything else returns
+            ' Only drive-letter paths such as "C:\a.mp3" and, on a machine without drive
+            ' letters, paths from the root such as "/a.mp3" are opened. Anything else returns
             ' without error or change.
-            If Strings.Right(Strings.Left(bestand, 2), 1) = ":" Then
+            If Strings.Right(Strings.Left(bestand, 2), 1) = ":" Or bestand.StartsWith("/") Then
 
                 ' The extension is the last three characters, so a name ending in ".flac"
                 ' gives "lac" and is rejected.
