@@ -269,7 +269,7 @@ Public Class FrmInstel
             If koppel Then
                 Dim cms As New System.Collections.ObjectModel.Collection(Of Settings.Command)
                 With cms
-                    .Add(New Settings.Command("open", "&Open", q + Application.ExecutablePath + q + "-msepl " + q + "%1" + q, True))
+                    .Add(New Settings.Command("open", "&Open", q + Application.ExecutablePath + q + " -msepl " + q + "%1" + q, True))
                 End With
                 rt.AddFileHandler(".MSEPL", "BeldeRex.Playlist", "BeldeRex Playlist Bestand", Application.ExecutablePath + ",1", cms)
             Else
@@ -285,7 +285,7 @@ Public Class FrmInstel
         If MessageBox.Show(tl.Value("wisurlg"), My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             ' File.Delete does not throw when the history file is absent.
             Dim mydoc As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\BeldeRex\Player"
-            Dim ges As String = mydoc + "\" + "ges.mse"
+            Dim ges As String = mydoc + "\" + "ges.renvobex"
             IO.File.Delete(ges)
         End If
     End Sub

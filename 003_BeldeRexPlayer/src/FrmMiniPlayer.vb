@@ -30,6 +30,7 @@ Public Class FrmMiniPlayer
         Dim tav As String = "&"
         Dim drp As String = "..."
         Dim reps As New ObjectModel.Collection(Of MLI.ReplaceRule) From {New MLI.ReplaceRule("%plst", pl_txt), New MLI.ReplaceRule("%e", tav), New MLI.ReplaceRule("%dp", ":")}
+        tl.AddReplaceRules(reps)
 
         'WerkbalkItems
         TSBOpen.Text = tl.Value("opb")
@@ -56,7 +57,7 @@ Public Class FrmMiniPlayer
         TSBVorige.Enabled = wmp.KanVorige
         ' While playing, the button pauses and follows KanPauze. In any other state a click starts
         ' playback, so it stays enabled.
-        If wmp.SpeelStatus = Engine.SpeelStatus.Playing Then
+        If wmp.SpeelStatus = Engine.SpeelStatus.afspelend Then
             TSBAfspPauze.Enabled = wmp.KanPauze
         Else
             TSBAfspPauze.Enabled = True
@@ -99,16 +100,16 @@ Public Class FrmMiniPlayer
 
     Private Sub TSBAfspPauze_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBAfspPauze.Click
         ' States other than Playing, Paused and Stopped are ignored.
-        If wmp.SpeelStatus = Engine.SpeelStatus.Playing Then
-            wmp.Functie(clPlayer.Commandos.AfspPauze)
-        ElseIf (wmp.SpeelStatus = Engine.SpeelStatus.Paused) Or (wmp.SpeelStatus = Engine.SpeelStatus.Stopped) Then
+        If wmp.SpeelStatus = Engine.SpeelStatus.afspelend Then
+            wmp.Functie(clPlayer.Commandos.Pauze)
+        ElseIf (wmp.SpeelStatus = Engine.SpeelStatus.gepauzeerd) Or (wmp.SpeelStatus = Engine.SpeelStatus.gestopt) Then
             wmp.Functie(clPlayer.Commandos.Afspelen)
         End If
 
     End Sub
 
     Private Sub TSBStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBStop.Click
-        wmp.Functie(clPlayer.Commandos.Stop)
+        wmp.Functie(clPlayer.Commandos.Stoppen)
     End Sub
 
     Private Sub TSBVorige_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBVorige.Click
@@ -179,10 +180,10 @@ Public Class FrmMiniPlayer
 
     Private Sub SpeelStatus(ByVal sts As Engine.SpeelStatus)
         Select Case sts
-            Case Engine.SpeelStatus.Playing
+            Case Engine.SpeelStatus.afspelend
                 TSBAfspPauze.Image = My.Resources.Pauze
                 TSBAfspPauze.Text = tl.Value("pze")
-            Case Engine.SpeelStatus.Stopped, Engine.SpeelStatus.Paused
+            Case Engine.SpeelStatus.gestopt, Engine.SpeelStatus.gepauzeerd
                 TSBAfspPauze.Image = My.Resources.Afspelen
                 TSBAfspPauze.Text = tl.Value("afsp")
         End Select

@@ -1,6 +1,6 @@
 Imports System.IO
 Public Class FrmUOpen
-    Private OFD As New OpenFileDialog
+    Friend OFD As New OpenFileDialog
     Public Shared Function OpenURL(ByVal hoofdform As IWin32Window, ByVal tl As MLI.Languages) As String
         Try
             Dim mainForm As New FrmUOpen

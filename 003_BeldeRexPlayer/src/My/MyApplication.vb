@@ -89,15 +89,15 @@ Namespace My
         End Function
 
         Private Sub WisRegisterInstellingen()
-            Dim k As New RegistryEditor(RegistryType.HKEY_CLASSES_ROOT)
+            Dim k As New RegistryEditor(RegistryType.ClassesRoot)
             Try
 
                 Dim _as As String = "AudioCD\shell\play\command"
-                ' Writes the value kept under "renvobex_back" back as the default value of the CD
+                ' Writes the value kept under "mse_back" back as the default value of the CD
                 ' play command, then removes that backup value.
-                Dim _kis As String = CType(k.GetSetting(_as, "renvobex_back", ""), String)
+                Dim _kis As String = CType(k.GetSetting(_as, "mse_back", ""), String)
                 k.SaveSetting(_as, "", _kis)
-                k.RemoveSetting(_as, "", "renvobex_back", False)
+                k.RemoveSetting(_as, "", "mse_back", False)
             Catch ex As Exception
 
             End Try

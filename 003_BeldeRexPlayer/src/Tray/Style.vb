@@ -82,8 +82,7 @@ Public Class style
 
                 ' Tag holds the bare folder name, the same value stored as the style setting and
                 ' accepted by LaadImages.
-                Dim start As Integer = item.LastIndexOf("\")
-                Dim mapnaam As String = item.Substring(start + 1)
+                Dim mapnaam As String = IO.Path.GetFileName(item)
                 Dim li As New ListViewItem(heet) : li.SubItems.Add(aut) : li.SubItems.Add(copy) : li.Tag = mapnaam
                 If My.Application.instel("stijl", "zwart").GetString() = mapnaam Then li.Font = New Font(li.Font, FontStyle.Bold)
                 kol.Add(li)
@@ -99,8 +98,7 @@ Public Class style
     ''' index is a position in the folder list from the last scan.
     ''' </summary>
     Public Sub LaadImages(ByVal index As Integer)
-        Dim start As Integer = _mappen(index).LastIndexOf("\")
-        Dim mapnaam As String = _mappen(index).Substring(start + 1)
+        Dim mapnaam As String = IO.Path.GetFileName(_mappen(index))
         LaadImages(mapnaam)
     End Sub
     ''' <summary>
@@ -147,11 +145,11 @@ Public Class style
     ''' </summary>
     Private Sub OpenAfbeeldingen()
         _il.Images.Clear()
-        _il.Images.Add(Image.FromFile(_best(_data.IndexOf("play"))))
-        _il.Images.Add(Image.FromFile(_best(_data.IndexOf("pause"))))
-        _il.Images.Add(Image.FromFile(_best(_data.IndexOf("stop"))))
-        _il.Images.Add(Image.FromFile(_best(_data.IndexOf("next"))))
-        _il.Images.Add(Image.FromFile(_best(_data.IndexOf("prev"))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("play")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("pause")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("stop")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("next")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("prev")))))
     End Sub
 End Class
 Public Class StijlBestaadNietExceptie : Inherits Exception : End Class

@@ -99,7 +99,7 @@ Public Class TrayControl
         If e.Button = Windows.Forms.MouseButtons.Left Then RaiseEvent CommandoUitvoeren(Me, New CommandoEventArgs(Player.Engine.clPlayer.Commandos.pauze))
     End Sub
     Private Sub niStop_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles niStop.MouseClick
-        If e.Button = Windows.Forms.MouseButtons.Left Then RaiseEvent CommandoUitvoeren(Me, New CommandoEventArgs(Player.Engine.clPlayer.Commandos.stop))
+        If e.Button = Windows.Forms.MouseButtons.Left Then RaiseEvent CommandoUitvoeren(Me, New CommandoEventArgs(Player.Engine.clPlayer.Commandos.Stoppen))
     End Sub
     Private Sub niVorig_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles niVorig.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then RaiseEvent CommandoUitvoeren(Me, New CommandoEventArgs(Player.Engine.clPlayer.Commandos.vorige))
