@@ -265,7 +265,6 @@ Partial Class FRMPlayer
         'tsPlaylist
         '
         Me.tsPlaylist.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbNieuw, Me.tsbToevoegen, Me.tsbVerwijder, Me.tsbOmhoog, Me.tsbOmlaag, Me.tsbPlOpenen, Me.tsbPlOpslaan, Me.tsbControleer})
-        Me.tsPlaylist.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.tsPlaylist.Name = "tsPlaylist"
         Me.tsPlaylist.TabIndex = 1
         '
@@ -334,56 +333,56 @@ Partial Class FRMPlayer
         '
         'tsbNieuw
         '
-        Me.tsbNieuw.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbNieuw.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbNieuw.Image = My.Resources.Resources.Nieuw
         Me.tsbNieuw.Name = "tsbNieuw"
         Me.tsbNieuw.Text = "%nwpl"
         '
         'tsbToevoegen
         '
-        Me.tsbToevoegen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbToevoegen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbToevoegen.Image = My.Resources.Resources.plusbutton
         Me.tsbToevoegen.Name = "tsbToevoegen"
         Me.tsbToevoegen.Text = "%bldn"
         '
         'tsbVerwijder
         '
-        Me.tsbVerwijder.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbVerwijder.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbVerwijder.Image = My.Resources.Resources.verwijder
         Me.tsbVerwijder.Name = "tsbVerwijder"
         Me.tsbVerwijder.Text = "%verw"
         '
         'tsbOmhoog
         '
-        Me.tsbOmhoog.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbOmhoog.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbOmhoog.Image = My.Resources.Resources.Omhoog
         Me.tsbOmhoog.Name = "tsbOmhoog"
         Me.tsbOmhoog.Text = "%omh"
         '
         'tsbOmlaag
         '
-        Me.tsbOmlaag.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbOmlaag.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbOmlaag.Image = My.Resources.Resources.Omlaag
         Me.tsbOmlaag.Name = "tsbOmlaag"
         Me.tsbOmlaag.Text = "%oml"
         '
         'tsbPlOpenen
         '
-        Me.tsbPlOpenen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbPlOpenen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbPlOpenen.Image = My.Resources.Resources.openknop
         Me.tsbPlOpenen.Name = "tsbPlOpenen"
         Me.tsbPlOpenen.Text = "%plopn"
         '
         'tsbPlOpslaan
         '
-        Me.tsbPlOpslaan.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbPlOpslaan.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbPlOpslaan.Image = My.Resources.Resources.opslaan
         Me.tsbPlOpslaan.Name = "tsbPlOpslaan"
         Me.tsbPlOpslaan.Text = "%plops"
         '
         'tsbControleer
         '
-        Me.tsbControleer.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
+        Me.tsbControleer.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.tsbControleer.Image = My.Resources.Resources.herladen
         Me.tsbControleer.Name = "tsbControleer"
         Me.tsbControleer.Text = "%plctr"
