@@ -1,5 +1,4 @@
 Imports BeldeRex.Player.Engine
-Imports BeldeRex.Player.Engine.Events
 
 ''' <summary>
 ''' The main window: it holds the player and its playlist, and joins the tray buttons, the LAN
