@@ -318,7 +318,8 @@ Public Class FRMPlayer
     ''' </summary>
     Private Sub mnCD_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles mnCD.DropDownOpening
         mnCD.DropDownItems.Clear()
-        For Each station As cdSpeler.CDStation In cdsp.KrijgStations()
+        Dim stations = cdsp.KrijgStations()
+        For Each station As cdSpeler.CDStation In stations
             Dim i As New ToolStripMenuItem(station.Naam, My.Resources.cdaudio, New EventHandler(AddressOf mnCDStation_Click))
             i.Enabled = station.isCdAudio
             i.Checked = cdsp.Gebruik AndAlso cdsp.HuidigStationIndex = station.Index
@@ -326,7 +327,7 @@ Public Class FRMPlayer
         Next
         mnCD.DropDownItems.Add(New ToolStripSeparator)
         Dim uitwerpen As New ToolStripMenuItem(tl.Value("uitw"), My.Resources.eject, New EventHandler(AddressOf mnUitwerpen_Click))
-        uitwerpen.Enabled = cdsp.KrijgStations().Count > 0
+        uitwerpen.Enabled = stations.Count > 0
         mnCD.DropDownItems.Add(uitwerpen)
     End Sub
 
@@ -421,7 +422,8 @@ Public Class FRMPlayer
     End Sub
 
     Private Sub tsbVerwijder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbVerwijder.Click
-        If GeselecteerdeIndex() <> -1 AndAlso Not cdsp.Gebruik Then plst.Verwijder(GeselecteerdeIndex())
+        Dim index As Integer = GeselecteerdeIndex()
+        If index <> -1 AndAlso Not cdsp.Gebruik Then plst.Verwijder(index)
     End Sub
 
     Private Sub Verplaatsen(ByVal sender As Object, ByVal e As EventArgs) Handles tsbOmhoog.Click, tsbOmlaag.Click

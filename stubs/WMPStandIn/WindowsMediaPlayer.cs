@@ -128,7 +128,7 @@ namespace WMPLib
         private readonly AxWMPLib.AxWindowsMediaPlayer _player;
         private readonly string _folder;
         private readonly int _number;
-        private bool _ejected;
+        private IWMPPlaylist _playlist;
 
         internal WMPCdrom(AxWMPLib.AxWindowsMediaPlayer player, int number, string drive, string folder)
         {
@@ -140,23 +140,26 @@ namespace WMPLib
 
         public string driveSpecifier { get; private set; }
 
+        /// <summary>Read once, as a disc is: the folder's files and their metadata stay until eject.</summary>
         public IWMPPlaylist Playlist
         {
             get
             {
-                if (_ejected || !Directory.Exists(_folder))
-                    return new Playlist(new IWMPMedia[0]);
+                if (_playlist != null)
+                    return _playlist;
+                if (!Directory.Exists(_folder))
+                    return _playlist = new Playlist(new IWMPMedia[0]);
                 var files = Directory.GetFiles(_folder)
                     .Where(f => AudioExtensions.Contains(Path.GetExtension(f).ToLowerInvariant()))
                     .OrderBy(f => f, StringComparer.Ordinal);
                 string letter = driveSpecifier.TrimEnd(':');
-                return new Playlist(files.Select((f, i) => (IWMPMedia)new Media("wmpcd://" + letter + "/" + (i + 1), f)));
+                return _playlist = new Playlist(files.Select((f, i) => (IWMPMedia)new Media("wmpcd://" + letter + "/" + (i + 1), f)));
             }
         }
 
         public void eject()
         {
-            _ejected = true;
+            _playlist = new Playlist(new IWMPMedia[0]);
             _player.RaiseCdromMediaChange(_number);
         }
     }
