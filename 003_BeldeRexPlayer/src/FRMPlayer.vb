@@ -293,8 +293,7 @@ Public Class FRMPlayer
     Private Sub frmPlaylist_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles frmPlaylist.FormClosing
         pnlPlaylist.Dock = DockStyle.Right
         Controls.Add(pnlPlaylist)
-        pnlPlaylist.SendToBack()
-        pnlSpeler.BringToFront()
+        Controls.SetChildIndex(pnlPlaylist, Controls.GetChildIndex(lblInfo))
         mnPlExtern.Checked = False
         frmPlaylist = Nothing
     End Sub

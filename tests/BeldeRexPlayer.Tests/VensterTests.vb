@@ -94,6 +94,7 @@ Public Class VensterTests
             Assert.True(venster.mnPlExtern.Checked)
             venster.PlaylistExtern()
             Assert.False(venster.mnPlExtern.Checked)
+            Assert.Equal(venster.Controls.GetChildIndex(venster.pnlSpeler) + 1, venster.Controls.GetChildIndex(venster.pnlPlaylist))
 
             mini.TSBSluit.PerformClick()
             Assert.True(Omgeving.WachtTot(Function() venster.Visible))
