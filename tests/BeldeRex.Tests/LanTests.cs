@@ -25,8 +25,9 @@ namespace BeldeRex.Tests
             var server = new TCPServer(IPAddress.Loopback, port);
             var texts = new System.Collections.Concurrent.BlockingCollection<string>();
             var stopped = new ManualResetEventSlim();
-            server.DataOntvangen += (s, e) => texts.Add(e.Tekst.TrimEnd('\0'));
-            server.ServerGestopt += (s, e) => stopped.Set();
+            int gestopt = 0;
+            server.DataOntvangen += (s, e) => texts.Add(e.Tekst);
+            server.ServerGestopt += (s, e) => { Interlocked.Increment(ref gestopt); stopped.Set(); };
             server.Start();
             Thread.Sleep(300);
             Assert.True(server.IsActief);
@@ -37,12 +38,21 @@ namespace BeldeRex.Tests
             Assert.True(texts.TryTake(out text, 5000));
             Assert.Equal("msetest", text);
 
+            // A peer that resets its connection leaves the server listening.
+            using (var reset = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp))
+            {
+                reset.LingerState = new LingerOption(true, 0);
+                reset.Connect(IPAddress.Loopback, port);
+                Thread.Sleep(300);
+            }
             klant.Verzend("/msepl:volgende");
             Assert.True(texts.TryTake(out text, 5000));
             Assert.Equal("/msepl:volgende", text);
 
             server.Stop();
             Assert.True(stopped.Wait(5000));
+            Thread.Sleep(300);
+            Assert.Equal(1, gestopt);
             Assert.False(server.IsActief);
         }
 

@@ -104,6 +104,7 @@ public sealed class TCPKlant
             finally
             {
                 _txt = "";
+                _client.Close();
             }
         }
     }

@@ -141,8 +141,8 @@ public sealed class TCPServer
         }
         finally
         {
-            // Raised here and possibly also by the listening thread's finally block, so handlers
-            // can run twice.
+            // Raised here only: the listening thread's finally block skips it once _actief is
+            // cleared.
             if (ServerGestopt != null)
                 ServerGestopt(this, new EventArgs());
         }
@@ -171,20 +171,31 @@ public sealed class TCPServer
                 while (_actief)
                 {
                     _client = _listener.AcceptTcpClient();
-                    NetworkStream stream = _client.GetStream();
-                    // One byte larger than the read size, so the last byte always stays zero.
-                    byte[] aBytes = new byte[_client.ReceiveBufferSize + 1];
-                    if (_client.Connected)
+                    try
                     {
-                        // One Read call: longer or split messages are cut off, and unused buffer
-                        // bytes remain zeros.
-                        stream.Read(aBytes, 0, _client.ReceiveBufferSize);
-                        // Decodes the whole buffer, so the text ends in NUL characters after the
-                        // received bytes.
-                        string incomming = Encoding.ASCII.GetString(aBytes);
-                        if (DataOntvangen != null)
-                            DataOntvangen(this, new InformatieOntvangenEventArgs(incomming, aBytes));
-
+                        NetworkStream stream = _client.GetStream();
+                        // One byte larger than the read size, so the last byte always stays zero.
+                        byte[] aBytes = new byte[_client.ReceiveBufferSize + 1];
+                        if (_client.Connected)
+                        {
+                            // One Read call: longer or split messages are cut off, and unused buffer
+                            // bytes remain zeros.
+                            int gelezen = stream.Read(aBytes, 0, _client.ReceiveBufferSize);
+                            // Only the received bytes are decoded.
+                            string incomming = Encoding.ASCII.GetString(aBytes, 0, gelezen);
+                            if (DataOntvangen != null)
+                                DataOntvangen(this, new InformatieOntvangenEventArgs(incomming, aBytes));
+                        }
+                    }
+                    catch (System.IO.IOException ex)
+                    {
+                        // A peer that resets its connection ends only that connection, not the
+                        // server.
+                        ProjectData.SetProjectError(ex);
+                        ProjectData.ClearProjectError();
+                    }
+                    finally
+                    {
                         _client.Close();
                     }
                 }
@@ -200,9 +211,14 @@ public sealed class TCPServer
         }
         finally
         {
-            _actief = false;
-            if (ServerGestopt != null)
-                ServerGestopt(this, new EventArgs());
+            // After Stop, which clears _actief and raises ServerGestopt itself, it is not raised
+            // a second time.
+            if (_actief)
+            {
+                _actief = false;
+                if (ServerGestopt != null)
+                    ServerGestopt(this, new EventArgs());
+            }
         }
     }
 }
