@@ -3,6 +3,8 @@
  * no Messenger, so this is a plain stand-in that lets the project's code run: only the functions
  * the code calls, with the types of its declarations.
  */
+#include <dlfcn.h>
+#include <stddef.h>
 #include <stdint.h>
 
 /* MSNMuziekInfo looks for Messenger windows: there are none here. */
@@ -27,6 +29,22 @@ int32_t ReleaseCapture(void)
 int32_t GetDC(int32_t hwnd)
 {
     return 0;
+}
+
+/* Screenshot: the stand-in screen's device context needs no release. */
+int32_t ReleaseDC(int32_t hwnd, int32_t hdc)
+{
+    return 1;
+}
+
+/* IconTools: an HICON here is a libgdiplus bitmap (see shell32.c), which is disposed. */
+int32_t DestroyIcon(void *icon)
+{
+    void *gdip = dlopen("libgdiplus.so.0", RTLD_LAZY);
+    if (gdip == NULL)
+        return 0;
+    int (*disposeImage)(void *) = (int (*)(void *))dlsym(gdip, "GdipDisposeImage");
+    return disposeImage(icon) == 0;
 }
 
 /* BackgroundImage: the stand-in desktop accepts the wallpaper file and reports success. */

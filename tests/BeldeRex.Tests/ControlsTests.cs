@@ -83,6 +83,12 @@ namespace BeldeRex.Tests
                 var back = new Combobox { File = file };
                 Assert.Equal(2, back.Items.Count);
                 Assert.Equal(-1, back.SelectedIndex);
+
+                // An image on the clipboard pastes nothing.
+                back.Text = "keep";
+                Clipboard.SetImage(new Bitmap(2, 2));
+                back.Paste();
+                Assert.Equal("keep", back.Text);
             }
         }
 
@@ -113,6 +119,10 @@ namespace BeldeRex.Tests
             Assert.False(tc.AreAllTabsLocked(false));
             tc.SelectedTab = pages[1];
             Assert.True(tc.AreAllTabsLocked(true));
+            tc.LockSelectedTab = true;
+            tc.LockSelectedTab = true;
+            Assert.True(tc.IsTabLocked(pages[1]));
+            tc.LockSelectedTab = false;
 
             tc.TabPages.Remove(pages[0]);
             Assert.Equal(2, tc.GetLockedTabs().Count);
@@ -132,6 +142,17 @@ namespace BeldeRex.Tests
             bar.Dock = DockStyle.Bottom;
             Assert.Equal(new Size(200, 30), bar.Size);
             Assert.Equal(BeldeRex.Controls.Orientation.Horizontal, bar.Orientation);
+
+            // A bar without width paints nothing instead of failing.
+            var empty = new PaintedBar { Width = 0, Height = 30 };
+            using (var bmp = new Bitmap(10, 30))
+            using (var g = Graphics.FromImage(bmp))
+                empty.Paint(g);
+        }
+
+        class PaintedBar : GradientBar
+        {
+            public void Paint(Graphics g) { OnPaint(new PaintEventArgs(g, ClientRectangle)); }
         }
 
         [Fact]

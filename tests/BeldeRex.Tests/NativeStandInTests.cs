@@ -62,6 +62,15 @@ namespace BeldeRex.Tests
 
                     box.OpenFolder(dir.Path + @"\missing\");
                     Assert.Single(errors);
+
+                    // Without a filter of its own the box lists every file.
+                    var plain = new BrowseBox { SmallFolderIcon = new Bitmap(16, 16) };
+                    frm.Controls.Add(plain);
+                    plain.OpenFolder(root);
+                    Assert.Equal(root, plain.Path);
+                    var all = Texts((System.Windows.Forms.ListView)plain.Controls[0]);
+                    Assert.Equal(5, all.Length);
+                    Assert.Contains("c.txt", all);
                 }
             }
         }

@@ -20,6 +20,8 @@ namespace BeldeRex.Tests
                 st.PutItem("tl", "English");
                 st.PutItem("vba", true, true);
                 st.PutItem("vol", 70);
+                st.PutItem("host", "a;b");
+                st.PutItem("size", 5000000000L);
                 Assert.Equal(55, st["pos", 55].GetInteger());
                 Assert.Null(st["missing"]);
                 st.Save();
@@ -30,6 +32,9 @@ namespace BeldeRex.Tests
                 Assert.Equal("app", back["vba"].User);
                 Assert.Equal(70, back["vol"].setting);
                 Assert.Equal(55, back["pos"].setting);
+                Assert.Equal("a;b", back["host"].setting);
+                Assert.Equal(Environment.UserName, back["host"].User);
+                Assert.Equal(5000000000L, back["size"].setting);
                 Assert.Contains("vol;30;System.Int32;someoneelse", File.ReadAllLines(file));
 
                 back.RemoveSettingsOfUser("someoneelse");

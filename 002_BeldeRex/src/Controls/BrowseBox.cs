@@ -14,7 +14,7 @@ namespace BeldeRex.Controls
     /// </summary>
     public class BrowseBox : Panel
     {
-        private string[] _filter;
+        private string[] _filter = new string[] { "*.*" };
         private Image _smallFolderIcon;
         private Image _largeFolderIcon;
         private BrowseBox.DisplayType _dt;
@@ -354,9 +354,8 @@ namespace BeldeRex.Controls
             try
             {
                 OpenFolder(_path);
-                // Removes the ".." entry at a drive root; this reads the first item, so an empty
-                // list throws here.
-                if ((this.Path.Length == 3 && lv.Items[0].Text == ".."))
+                // Removes the ".." entry at a drive root, if the list has any item.
+                if ((this.Path.Length == 3 && lv.Items.Count > 0 && lv.Items[0].Text == ".."))
                 {
                     lv.Items[0].Remove();
                 }
@@ -444,11 +443,12 @@ namespace BeldeRex.Controls
             finally
             {
                 // Runs even on failure: the width of -1 sizes the column to its longest item, and
-                // PathChanged is raised with the requested path whether or not it opened.
+                // PathChanged is raised with the current path, which stays the old one when the
+                // requested path did not open.
                 lv.Columns[0].Width = -1;
                 if (this.PathChanged != null)
                 {
-                    PathChanged(path);
+                    PathChanged(_path);
                 }
             }
         }
@@ -523,7 +523,7 @@ namespace BeldeRex.Controls
         }
         private void lv_ItemActivate(object sender, EventArgs e)
         {
-            if (lv.SelectedItems[0].Index == -1)
+            if (lv.SelectedItems.Count == 0 || lv.SelectedItems[0].Index == -1)
             {
                 return;
             }

@@ -59,12 +59,14 @@ namespace BeldeRex.Controls
             {
                 // The list is cleared first, so afterwards it holds exactly the file's lines.
                 this.Items.Clear();
-                StreamReader sr = new StreamReader(_file);
-                while (!sr.EndOfStream)
+                using (StreamReader sr = new StreamReader(_file))
                 {
-                    Items.Add(sr.ReadLine());
+                    while (!sr.EndOfStream)
+                    {
+                        Items.Add(sr.ReadLine());
+                    }
+                    sr.Close();
                 }
-                sr.Close();
             }
             catch { SaveFile(); }
             finally
@@ -88,14 +90,15 @@ namespace BeldeRex.Controls
                     AddCurrent();
 
                 var enume = Items.GetEnumerator();
-                StreamWriter sr = new StreamWriter(_file);
-
-                while (enume.MoveNext())
+                using (StreamWriter sr = new StreamWriter(_file))
                 {
-                    // One item per line, the format OpenFile reads back.
-                    sr.WriteLine(enume.Current.ToString());
+                    while (enume.MoveNext())
+                    {
+                        // One item per line, the format OpenFile reads back.
+                        sr.WriteLine(enume.Current.ToString());
+                    }
+                    sr.Close();
                 }
-                sr.Close();
             }
             catch
             { 
@@ -111,8 +114,10 @@ namespace BeldeRex.Controls
 
         public void Paste()
         {
-            string cbt = Clipboard.GetDataObject().GetData(DataFormats.Text, false).ToString();
-            SelectedText = cbt;
+            // Clipboard data without text, such as an image, pastes nothing.
+            object cbt = Clipboard.GetDataObject().GetData(DataFormats.Text, false);
+            if (cbt != null)
+                SelectedText = cbt.ToString();
         }
 
         public void Copy()

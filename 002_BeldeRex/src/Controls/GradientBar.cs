@@ -35,8 +35,10 @@ namespace BeldeRex.Controls
             base.OnPaint(e);
 
             Graphics g = e.Graphics;
-            // LinearGradientBrush rejects an empty rectangle, so painting needs a non-zero client
-            // size.
+            // LinearGradientBrush rejects an empty rectangle, so a bar without width or height
+            // paints nothing.
+            if (ClientRectangle.Width == 0 || ClientRectangle.Height == 0)
+                return;
             LinearGradientBrush backbrush = new LinearGradientBrush(ClientRectangle, _b_k1, _b_k2, _g_m);
             Rectangle _Trect = new Rectangle(0, 0, ClientSize.Width, ClientSize.Height);
 
@@ -51,6 +53,7 @@ namespace BeldeRex.Controls
                 // HideText only skips the caption. The gradient is still painted.
                 if (_v_text == false)
                     g.DrawString(Text, Font, fontbrush, 0, 0);
+                fontbrush.Dispose();
             }
             else if (_g_m == LinearGradientMode.Horizontal)
             {
@@ -61,7 +64,9 @@ namespace BeldeRex.Controls
                 SolidBrush fontbrush = new SolidBrush(_t_color);
                 if (_v_text == false)
                     g.DrawString(Text, Font, fontbrush, 0, 0);
+                fontbrush.Dispose();
             }
+            backbrush.Dispose();
         }
 
         /// <summary>

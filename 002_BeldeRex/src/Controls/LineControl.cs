@@ -169,6 +169,9 @@ namespace BeldeRex.Controls
                 // Only an XPStyle value outside the defined members reaches here.
                 default: throw new IncorrectDisplayTypeException();
             }
+            linePen.Dispose();
+            linePenWhite.Dispose();
+            XPLine.Dispose();
         }
 
         /// <summary>
@@ -187,6 +190,8 @@ namespace BeldeRex.Controls
 
             g.DrawLine(linePen, beginPunt, eindPunt);
             g.DrawLine(linePenWhite, _vwStart, _vwEind);
+            linePen.Dispose();
+            linePenWhite.Dispose();
         }
        
         protected override void OnPaint(PaintEventArgs pe) 

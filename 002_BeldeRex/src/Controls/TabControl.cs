@@ -199,7 +199,7 @@ namespace BeldeRex.Controls
 				{
 					_lockedTabs.Add(this.SelectedTab);
 				}
-				else
+				else if(!value)
 				{
 					try
 					{
@@ -411,9 +411,10 @@ namespace BeldeRex.Controls
 					if(lHoveringTab != null && !dragRect.Contains(e.X, e.Y))
 					{
 						this.DoDragDrop(lHoveringTab, DragDropEffects.All);
+						// Cleared once the drag has started, so smaller moves keep the press point.
+						this.dragStartPos = Point.Empty;
 					}
 				}
-				this.dragStartPos = Point.Empty;
 			}
 		}
 		

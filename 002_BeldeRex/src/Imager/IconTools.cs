@@ -33,6 +33,9 @@ namespace BeldeRex.Imager
 
             [DllImport("shell32.dll")]
             public static extern IntPtr SHGetFileInfo(string pszPath, uint dwFileAttributes, ref SHFILEINFO psfi, uint cbSizeFileInfo, uint uFlags);
+
+            [DllImport("user32.dll")]
+            public static extern bool DestroyIcon(IntPtr hIcon);
         }
 
         /// <summary>
@@ -52,7 +55,10 @@ namespace BeldeRex.Imager
             {
                 Win32.SHGetFileInfo(path, 0, ref shinfo, (uint)Marshal.SizeOf(shinfo), Win32.SHGFI_ICON | Win32.SHGFI_LARGEICON);
             }
-            return Icon.FromHandle(shinfo.hIcon);
+            // The returned icon is a copy that owns its handle, so the shell's handle is destroyed.
+            Icon icoon = (Icon)Icon.FromHandle(shinfo.hIcon).Clone();
+            Win32.DestroyIcon(shinfo.hIcon);
+            return icoon;
         }
 
         public static Icon ImageToIcon(Image sourceImage)
@@ -60,7 +66,10 @@ namespace BeldeRex.Imager
             Icon t = null;
             Bitmap icon = new Bitmap(sourceImage);
             // GetHicon creates a separate icon handle, so the bitmap can be disposed right after.
-            t = System.Drawing.Icon.FromHandle(icon.GetHicon());
+            // The returned icon is a copy that owns its handle, so that handle is destroyed.
+            IntPtr hIcon = icon.GetHicon();
+            t = (Icon)System.Drawing.Icon.FromHandle(hIcon).Clone();
+            Win32.DestroyIcon(hIcon);
             icon.Dispose();
 
             return t;

@@ -16,6 +16,9 @@ namespace BeldeRex.Imager
 
 		[DllImport("user32.dll", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
 		private static extern int GetDC(int hwnd);
+
+		[DllImport("user32.dll", ExactSpelling = true, SetLastError = true)]
+		private static extern int ReleaseDC(int hwnd, int hdc);
 		
 		public static Bitmap TakeScreenshot(Rectangle Area)
 		{
@@ -23,8 +26,11 @@ namespace BeldeRex.Imager
 			Graphics g = Graphics.FromImage(TempImage);
 			IntPtr hdc = g.GetHdc();
 			// Copies from the screen device context (GetDC(0)) at the area's top-left into the
-			// bitmap at 0,0; the raster-op constant is passed through unchanged.
-			BitBlt(hdc.ToInt32(), 0, 0, Area.Width, Area.Height, GetDC(0), Area.Left, Area.Top, 13369376);
+			// bitmap at 0,0; the raster-op constant is passed through unchanged. The screen's
+			// device context is released again after the copy.
+			int schermDC = GetDC(0);
+			BitBlt(hdc.ToInt32(), 0, 0, Area.Width, Area.Height, schermDC, Area.Left, Area.Top, 13369376);
+			ReleaseDC(0, schermDC);
 			// The HDC must be released before the Graphics is disposed or the bitmap is used
 			// again.
 			g.ReleaseHdc(hdc);

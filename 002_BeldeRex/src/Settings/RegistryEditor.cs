@@ -127,11 +127,14 @@ namespace BeldeRex.Settings
         {
             try
             {
-                // Opens the key writable even though it only reads. A missing key or value gives
-                // the default, since any exception is caught.
-                object o = GetKey(path, true).GetValue(valueName);
-                if (o == null) o = @default;
-                return o;
+                // Opens the key read-only, as it only reads. A missing key or value gives the
+                // default, since any exception is caught.
+                using (RegistryKey k = GetKey(path, false))
+                {
+                    object o = k.GetValue(valueName);
+                    if (o == null) o = @default;
+                    return o;
+                }
             }
             catch
             {
@@ -150,18 +153,18 @@ namespace BeldeRex.Settings
         }
         public void SaveSetting(string path, string valueName, object value)
         {
-            RegistryKey rk = getRootKey(true);
             // Creates every missing key on the path, then writes the value; an empty value name
             // writes the default value of the key.
-            rk = rk.CreateSubKey(path);
-            rk.SetValue(valueName, value);
+            using (RegistryKey root = getRootKey(true))
+            using (RegistryKey rk = root.CreateSubKey(path))
+                rk.SetValue(valueName, value);
         }
         public void SaveSetting(string path, string valueName, object value, ValueType valueType)
         {
-            RegistryKey rk = getRootKey(true);
-            rk = rk.CreateSubKey(path);
-            // The cast only holds if the numbers of ValueType match those of RegistryValueKind.
-            rk.SetValue(valueName, value, (RegistryValueKind)valueType);
+            using (RegistryKey root = getRootKey(true))
+            using (RegistryKey rk = root.CreateSubKey(path))
+                // The cast only holds if the numbers of ValueType match those of RegistryValueKind.
+                rk.SetValue(valueName, value, (RegistryValueKind)valueType);
         }
         public void RemoveSetting(RegistryType type, string path, string subPath, string value, bool clearDefault)
         {

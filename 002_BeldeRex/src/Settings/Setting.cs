@@ -20,22 +20,24 @@ namespace BeldeRex.Settings
 
         /// <summary>
         /// Parses one line written by SettingTools.Save, for example
-        /// "Visible;True;System.Boolean;app" gives a Boolean true. Int64 is read back as Int32, so
-        /// larger values throw OverflowException. Unknown types stay strings.
+        /// "Visible;True;System.Boolean;app" gives a Boolean true. The type and user are the last
+        /// two fields, so a value may hold semicolons. Unknown types stay strings.
         /// </summary>
         protected internal Setting(string OpenString)
         {
-            string[] setStr = OpenString.Split(new char[] { ';' }, 4);
+            string[] setStr = OpenString.Split(new char[] { ';' });
+            int n = setStr.Length;
             _name = setStr[0];
-            switch (setStr[2])
+            string waarde = string.Join(";", setStr, 1, n - 3);
+            switch (setStr[n - 2])
             {
-                case "System.String": _setting = setStr[1]; break;
-                case "System.Boolean": _setting = Convert.ToBoolean(setStr[1]); break;
-                case "System.Int32":
-                case "System.Int64": _setting = Convert.ToInt32(setStr[1]); break;
-                default: _setting = setStr[1]; break;
+                case "System.String": _setting = waarde; break;
+                case "System.Boolean": _setting = Convert.ToBoolean(waarde); break;
+                case "System.Int32": _setting = Convert.ToInt32(waarde); break;
+                case "System.Int64": _setting = Convert.ToInt64(waarde); break;
+                default: _setting = waarde; break;
             }
-            _user = setStr[3];
+            _user = setStr[n - 1];
         }
 
         /// <summary>

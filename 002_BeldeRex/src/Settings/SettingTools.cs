@@ -203,6 +203,7 @@ namespace BeldeRex.Settings
                     Setting set = new Setting(name, Default, user);
 
                     _set_col.Add(set);
+                    set.SettingChanged += new EventHandler(SetChanged);
                     return set;
                 }
             }
@@ -225,25 +226,27 @@ namespace BeldeRex.Settings
         {
             // Each line has the form name;value;type;user, for example
             // "Width;640;System.Int32;app". The existing file is overwritten.
-            StreamWriter sw = new StreamWriter(_file);
-            var Settingsenum = _set_col.GetEnumerator();
-            var OtherUsersenum = _ou_set_col.GetEnumerator();
-
-            // Other users are written first. Read routes every line by its user field, so order
-            // does not matter.
-            while (OtherUsersenum.MoveNext())
+            using (StreamWriter sw = new StreamWriter(_file))
             {
-                Setting ss = OtherUsersenum.Current;
-                sw.WriteLine(ss.Name + ";" + ss.setting.ToString() + ";" + ss.GetSettingsType().ToString() + ";" + ss.User);
-            }
+                var Settingsenum = _set_col.GetEnumerator();
+                var OtherUsersenum = _ou_set_col.GetEnumerator();
 
-            while (Settingsenum.MoveNext())
-            {
-                Setting s = Settingsenum.Current;
-                sw.WriteLine(s.Name + ";" + s.setting.ToString() + ";" + s.GetSettingsType().ToString() + ";" + s.User);
-            }
+                // Other users are written first. Read routes every line by its user field, so order
+                // does not matter.
+                while (OtherUsersenum.MoveNext())
+                {
+                    Setting ss = OtherUsersenum.Current;
+                    sw.WriteLine(ss.Name + ";" + ss.setting.ToString() + ";" + ss.GetSettingsType().ToString() + ";" + ss.User);
+                }
 
-            sw.Close();
+                while (Settingsenum.MoveNext())
+                {
+                    Setting s = Settingsenum.Current;
+                    sw.WriteLine(s.Name + ";" + s.setting.ToString() + ";" + s.GetSettingsType().ToString() + ";" + s.User);
+                }
+
+                sw.Close();
+            }
         }
 
         /// <summary>
@@ -261,8 +264,8 @@ namespace BeldeRex.Settings
         /// </summary>
         public void Read()
         {
-            // Read replaces everything in memory. Each line needs at least four fields, or
-            // strings[3] throws IndexOutOfRangeException.
+            // Read replaces everything in memory. A line with fewer than four fields may throw.
+            // The user is the last field, so a value may hold semicolons.
             _set_col.Clear();
             _ou_set_col.Clear();
             StreamReader sr = new StreamReader(_file);
@@ -271,16 +274,16 @@ namespace BeldeRex.Settings
                 while (!sr.EndOfStream)
                 {
                     string openstring = sr.ReadLine();
-                    string[] strings = openstring.Split(new char[] { ';' }, 4);
+                    string[] strings = openstring.Split(new char[] { ';' });
                     // Shared and own lines become editable settings. All others go to the
                     // other-users list.
-                    if (strings[3] == "app")
+                    if (strings[strings.Length - 1] == "app")
                     {
                         Setting s = new Setting(openstring);
                         _set_col.Add(s);
                         s.SettingChanged += new EventHandler(SetChanged);
                     }
-                    else if (strings[3] == User())
+                    else if (strings[strings.Length - 1] == User())
                     {
                         Setting s = new Setting(openstring);
                         _set_col.Add(s);
