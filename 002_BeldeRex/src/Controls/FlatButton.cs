@@ -154,6 +154,10 @@ namespace BeldeRex.Controls
 			// such as a null value, is swallowed and leaves the old text.
 			set {
 				try {
+					// A language set before stops updating this button.
+					if (_lng != null) {
+						_lng.NewFile -= new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_lng_NewFile);
+					}
 					_lng = value;
 					_lng.NewFile += new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_lng_NewFile);
 					if (_l_val != null && _l_val != "") {
@@ -223,6 +227,7 @@ namespace BeldeRex.Controls
 						g.DrawLine(p, w - 2, 0, w - 2, h - 2);
 					}
 				}
+				p.Dispose();
 			}
 		}
 		
@@ -347,6 +352,8 @@ namespace BeldeRex.Controls
 			// Normal state fills with a transparent brush, so the parent's background shows
 			// through.
 			Brush b = Brushes.Transparent;
+			// Only the brushes made here are disposed after drawing, not the shared ones.
+			bool eigen = false;
 			switch (state) {
 				case ButtonState.Disabled:
 					b = SystemBrushes.GrayText;
@@ -357,16 +364,22 @@ namespace BeldeRex.Controls
 				case ButtonState.MouseHover:
 					// A new SolidBrush is made on every hover or press repaint.
 					b = new SolidBrush(_mh_Color);
+					eigen = true;
 					break;
 				case ButtonState.MouseDefaultDown:
 					b = new SolidBrush(_md_Color);
+					eigen = true;
 					break;
 				case ButtonState.MouseOtherDown:
 					b = new SolidBrush(_mod_Color);
+					eigen = true;
 					break;
 			}
 			
 			DrawButton(e.Graphics, b);
+			if (eigen) {
+				b.Dispose();
+			}
 		}
 		
 		private void _lng_NewFile(object sender, BeldeRex.Events.NewLanguageEventArgs e)

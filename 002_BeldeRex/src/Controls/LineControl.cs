@@ -58,6 +58,9 @@ namespace BeldeRex.Controls
             {
                 try
                 {
+                    // A language set before stops updating this caption.
+                    if (_lang != null)
+                        _lang.NewFile -= new EventHandler<NewLanguageEventArgs>(_lang_NewFile);
                     _lang = value;
                     // Subscribing to NewFile makes the caption follow when the Languages object
                     // loads another file.
@@ -207,7 +210,8 @@ namespace BeldeRex.Controls
                     SizeF textSize = GetTextSize(drawsurface);
                     // The text is centred vertically on the line, starting WhiteSpace from the
                     // left.
-                    drawsurface.DrawString(Text, Font, new SolidBrush(ForeColor), WhiteSpace, Height / 2 - textSize.Height / 2);
+                    using (SolidBrush tekstBrush = new SolidBrush(ForeColor))
+                        drawsurface.DrawString(Text, Font, tekstBrush, WhiteSpace, Height / 2 - textSize.Height / 2);
                 }
                 // Height / 2 is integer division, and the + 1 moves the line one pixel below the
                 // middle. Height 25 gives Y = 13.

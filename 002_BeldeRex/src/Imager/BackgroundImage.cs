@@ -51,8 +51,11 @@ namespace BeldeRex.Imager
         public int WindowsBackground(string file)
         {
             try{
-                // Image.FromFile keeps the file locked while the image lives.
-                p_afb = Image.FromFile(file);
+                // The file is read into a copy, so it is not kept locked; the previous image is
+                // released.
+                if (p_afb != null) p_afb.Dispose();
+                using (Image bron = Image.FromFile(file))
+                    p_afb = new Bitmap(bron);
                 return WindowsBackground();
             }catch(Exception ex){throw ex;}
         }

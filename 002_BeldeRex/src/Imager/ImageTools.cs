@@ -28,6 +28,7 @@ namespace BeldeRex.Imager
 
             Graphics g = Graphics.FromImage(clone);
             g.DrawImage(original, 0, 0);
+            g.Dispose();
             return clone;
         }
     }

@@ -58,6 +58,7 @@ namespace BeldeRex.Imager
 			} else {
 				returnImg = CopyImage(tmpImg, additionalOffset, new Size(ctl.Width - additionalOffset.X, ctl.Height - additionalOffset.Y));
 			}
+			tmpImg.Dispose();
 			
 			return returnImg;
 		}
@@ -68,6 +69,7 @@ namespace BeldeRex.Imager
 			returnImg = new Bitmap(size.Width, size.Height);
 			Graphics g = System.Drawing.Graphics.FromImage(returnImg);
 			g.DrawImage(source, 0, 0, new Rectangle(offset, size), GraphicsUnit.Pixel);
+			g.Dispose();
 			return returnImg;
 		}
 		
