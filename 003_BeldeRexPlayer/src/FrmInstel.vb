@@ -190,7 +190,8 @@ Public Class FrmInstel
             For i As Integer = 0 To lvStijl.Columns.Count - 1
                 lvStijl.Columns(i).AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
             Next
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "BeldeRex", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -242,16 +243,19 @@ Public Class FrmInstel
 
             If chkKoppelAanCD.Checked Then
                 ' The current default command is read before it is overwritten and kept in
-                ' "mse_back". Swapping these steps would lose the previous handler.
+                ' "mse_back". Swapping these steps would lose the previous handler. While already
+                ' linked, the default is the player's own command and the backup stays.
                 Dim backup As String = CStr(re.GetSetting(_pad, "", String.Empty))
-                re.SaveSetting(_pad, "mse_back", backup)
+                If backup <> cdsppad Then re.SaveSetting(_pad, "mse_back", backup)
                 re.SaveSetting(_pad, "", cdsppad)
             Else
                 ' Restores the command saved in "mse_back" when linking, then removes the backup
-                ' value.
-                Dim backup As String = CStr(re.GetSetting(_pad, "mse_back", String.Empty))
-                re.SaveSetting(_pad, "", backup)
-                re.RemoveSetting(_pad, "", "mse_back", False)
+                ' value. Without a backup the player was never linked and nothing changes.
+                Dim backup As Object = re.GetSetting(_pad, "mse_back", Nothing)
+                If backup IsNot Nothing Then
+                    re.SaveSetting(_pad, "", CStr(backup))
+                    re.RemoveSetting(_pad, "", "mse_back", False)
+                End If
             End If
 
 
@@ -293,7 +297,7 @@ Public Class FrmInstel
     Private Sub FBSServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FBSServer.Click
         If Not lan Is Nothing AndAlso lan.IsActief Then
             lan.StopServer()
-        Else
+        ElseIf Not lan Is Nothing Then
             ' The combo index is used directly into MijnLokaleAdressen. It relies on that list
             ' having the same order as MijnIPStringArray.
             lan.SetIp(TCPServer.MijnLokaleAdressen()(cmbServ.SelectedIndex))

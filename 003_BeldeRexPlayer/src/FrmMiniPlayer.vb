@@ -232,8 +232,9 @@ Public Class FrmMiniPlayer
     End Sub
 
     Private Sub mnOver_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnOver.Click
-        Dim infoVenster As New FrmOver(tl)
-        infoVenster.ShowDialog(Me)
+        Using infoVenster As New FrmOver(tl)
+            infoVenster.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub cmsMPlayer_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsMPlayer.Opening
@@ -261,6 +262,8 @@ Public Class FrmMiniPlayer
 
     Private Sub tl_NewFile(ByVal sender As Object, ByVal e As NewLanguageEventArgs) Handles tl.NewFile
         ZetTaal()
+        ' As in Load, the play/pause caption follows the play state after ZetTaal.
+        SpeelStatus(wmp.SpeelStatus)
     End Sub
 
 End Class

@@ -3,35 +3,40 @@ Public Class FrmUOpen
     Friend OFD As New OpenFileDialog
     Public Shared Function OpenURL(ByVal hoofdform As IWin32Window, ByVal tl As MLI.Languages) As String
         Try
-            Dim mainForm As New FrmUOpen
-            Dim mPFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\BeldeRex\Player"
-            Dim files As String = mPFolder & "\ges.renvobex"
-            If File.Exists(files) Then
-                Dim r As New StreamReader(files)
-                While Not r.EndOfStream()
-                    mainForm.cmbBladeren.Items.Add(r.ReadLine)
-                End While
-                r.Close()
-            End If
+            Using mainForm As New FrmUOpen, bladerDialoog As OpenFileDialog = mainForm.OFD
+                Dim mPFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\BeldeRex\Player"
+                Dim files As String = mPFolder & "\ges.renvobex"
+                If File.Exists(files) Then
+                    Dim r As New StreamReader(files)
+                    While Not r.EndOfStream()
+                        mainForm.cmbBladeren.Items.Add(r.ReadLine)
+                    End While
+                    r.Close()
+                End If
 
-            ' This also sets the browse filter, so it must run before ShowDialog.
-            mainForm.ZetTaal(tl)
+                ' This also sets the browse filter, so it must run before ShowDialog.
+                mainForm.ZetTaal(tl)
 
-            Dim dr As DialogResult = mainForm.ShowDialog(hoofdform)
+                Dim dr As DialogResult = mainForm.ShowDialog(hoofdform)
 
-            If dr = DialogResult.OK Then
-                'Bestand opslaan!
-                Dim w As New StreamWriter(files)
-                For Each str As Object In mainForm.cmbBladeren.Items
-                    w.WriteLine(str)
-                Next
-                w.Close()
-                Return mainForm.cmbBladeren.Text
-            Else
-                Return ""
-            End If
+                If dr = DialogResult.OK Then
+                    'Bestand opslaan!
+                    ' A history that cannot be written does not undo the confirmed choice.
+                    Try
+                        Dim w As New StreamWriter(files)
+                        For Each str As Object In mainForm.cmbBladeren.Items
+                            w.WriteLine(str)
+                        Next
+                        w.Close()
+                    Catch
+                    End Try
+                    Return mainForm.cmbBladeren.Text
+                Else
+                    Return ""
+                End If
+            End Using
         Catch ex As Exception
-            ' Any failure returns an empty string, the same value as a cancel.
+            ' Any other failure returns an empty string, the same value as a cancel.
             Return ""
         End Try
     End Function
@@ -53,7 +58,7 @@ Public Class FrmUOpen
         ' text, such as a web address, is accepted.
         If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Left(path, 2), 1) = ":" Then
             Select Case LCase(Microsoft.VisualBasic.Right(path, 3))
-                Case "mp3", "wma", "wav", "mid"
+                Case "mp3", "wma", "wav", "mid", "avi", "mpg", "wmv"
                     knpOK.Enabled = True
                 Case Else
                     knpOK.Enabled = False

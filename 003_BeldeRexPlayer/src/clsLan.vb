@@ -78,6 +78,7 @@ Public Class clsLan
                 _cmd = functies.volgende
             Else
                 'do nothing
+                Exit Sub
             End If
             RaiseEvent Commando(_cmd)
         End If

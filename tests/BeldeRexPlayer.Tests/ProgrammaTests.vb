@@ -21,8 +21,8 @@ Public Class ProgrammaTests
             reg.SaveSetting(cd, "", "speler -cd")
             reg.SaveSetting(cd, "mse_back", "oude speler")
             reg.SaveSetting(".MSEPL", "", "BeldeRex.Playlist")
-            RegistryEditor.GetKey(RegistryType.ClassesRoot, cd, True).Flush()
-            RegistryEditor.GetKey(RegistryType.ClassesRoot, ".MSEPL", True).Flush()
+            RegistryEditor.GetKey(RegistryType.ClassesRoot, cd, True).Close()
+            RegistryEditor.GetKey(RegistryType.ClassesRoot, ".MSEPL", True).Close()
             Try
                 Dim p = Programma.Start(o, "-delete")
                 Assert.True(p.WaitForExit(60000))

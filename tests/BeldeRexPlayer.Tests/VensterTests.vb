@@ -142,6 +142,43 @@ Public Class VensterTests
                                               End Sub)
             Assert.Equal("", FrmUOpen.OpenURL(Nothing, tl))
             Assert.Equal({url}, geschiedenis)
+
+            ' A video file, which the browse filter offers, can be opened.
+            Using f As New FrmUOpen
+                f.cmbBladeren.Text = "C:\film.avi"
+                Assert.True(f.knpOK.Enabled)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FrmInstelKeepsAnotherProgramsCDCommandAndNeedsNoLan()
+        Using o As New Omgeving
+            Dim tl As New MLI.Languages(Omgeving.AppMap)
+            tl.FromLanguageName("Nederlands")
+            Dim reg As New BeldeRex.Settings.RegistryEditor(BeldeRex.Settings.RegistryType.ClassesRoot)
+            Const pad As String = "AudioCD\shell\play\command"
+            reg.SaveSetting(pad, "", "ander.exe %1")
+            Try
+                Using f As New FrmInstel(tl, Nothing, Nothing)
+                    ' Never linked: unlinking leaves the other program's command.
+                    f.chkKoppelAanCD.Checked = False
+                    f.KoppelCD()
+                    Assert.Equal("ander.exe %1", reg.GetSetting(pad, "", Nothing))
+                    ' Linked twice, then unlinked: the first backup comes back.
+                    f.chkKoppelAanCD.Checked = True
+                    f.KoppelCD()
+                    f.KoppelCD()
+                    Assert.NotEqual("ander.exe %1", reg.GetSetting(pad, "", Nothing))
+                    f.chkKoppelAanCD.Checked = False
+                    f.KoppelCD()
+                    Assert.Equal("ander.exe %1", reg.GetSetting(pad, "", Nothing))
+                    ' Without a LAN link the server button does nothing.
+                    f.FBSServer.PerformClick()
+                End Using
+            Finally
+                reg.RemoveSetting("", "AudioCD", "", False)
+            End Try
         End Using
     End Sub
 

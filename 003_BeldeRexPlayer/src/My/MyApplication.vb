@@ -59,13 +59,12 @@ Namespace My
                         Try
                             Dim pad As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\BeldeRex\Player"
                             Try
-                                ' If deleting the folder throws, the registry cleanup is skipped
-                                ' as well.
                                 System.IO.Directory.Delete(pad, True)
-                                WisRegisterInstellingen()
                             Catch ex As Exception
 
                             End Try
+                            ' The registry is cleaned up even when the folder could not be deleted.
+                            WisRegisterInstellingen()
 
                         Catch ex As Exception
 
@@ -94,10 +93,13 @@ Namespace My
 
                 Dim _as As String = "AudioCD\shell\play\command"
                 ' Writes the value kept under "mse_back" back as the default value of the CD
-                ' play command, then removes that backup value.
-                Dim _kis As String = CType(k.GetSetting(_as, "mse_back", ""), String)
-                k.SaveSetting(_as, "", _kis)
-                k.RemoveSetting(_as, "", "mse_back", False)
+                ' play command, then removes that backup value. Without a backup the player was
+                ' never linked and the command stays.
+                Dim _kis As Object = k.GetSetting(_as, "mse_back", Nothing)
+                If _kis IsNot Nothing Then
+                    k.SaveSetting(_as, "", CType(_kis, String))
+                    k.RemoveSetting(_as, "", "mse_back", False)
+                End If
             Catch ex As Exception
 
             End Try

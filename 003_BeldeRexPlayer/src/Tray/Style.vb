@@ -49,8 +49,9 @@ Public Class style
     Public ReadOnly Property AlleStylen() As Microsoft.VisualBasic.Collection
         Get
             Dim kol As New Microsoft.VisualBasic.Collection
-            Dim mappen As Collections.ObjectModel.Collection(Of String) = _mappen
+            ' The folder list is taken after the rescan, so it holds the styles there are now.
             Inlezen()
+            Dim mappen As Collections.ObjectModel.Collection(Of String) = _mappen
             For Each item In mappen
                 Dim bestand As String = item & "\style.renvobex"
                 Dim sr As New IO.StreamReader(bestand)
@@ -75,9 +76,8 @@ Public Class style
                                 Case Else : End Select
                     End Select
                 End While
-                ' Without a name for the current language, the configured style setting is shown
-                ' instead.
-                If heet = "" Then heet = My.Application.instel("stijl", "zwart").GetString()
+                ' Without a name for the current language, the folder name is shown instead.
+                If heet = "" Then heet = IO.Path.GetFileName(item)
                 sr.Close()
 
                 ' Tag holds the bare folder name, the same value stored as the style setting and
@@ -117,6 +117,8 @@ Public Class style
             While sr.EndOfStream = False
                 Dim g As String = sr.ReadLine()
                 s = Split(g, ";")
+                ' A line without a semicolon, such as a blank line, holds no key and value.
+                If s.Length < 2 Then Continue While
                 Select Case Left(LCase(s(0)), 2)
                     Case "nm" : If Right(LCase(s(0)), _tl.Length) = _tl Then _naam = s(1)
                     Case Else

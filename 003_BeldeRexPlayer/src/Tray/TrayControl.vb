@@ -84,10 +84,13 @@ Public Class TrayControl
         Finally
             ' The NieuweStijl event from the style constructor fires before _style is assigned, so
             ' the handler does not run and icons are set here. This also runs when loading throws.
-            ' Indexes follow OpenAfbeeldingen: 3 next, 4 prev.
-            niVolgend.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(3)) : niVorig.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(4))
-            niStop.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(2)) : niPauze.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(1))
-            niAfspelen.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(0))
+            ' Indexes follow OpenAfbeeldingen: 3 next, 4 prev. Without the five images loading
+            ' failed, and that failure is passed on.
+            If imlPlayer.Images.Count = 5 Then
+                niVolgend.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(3)) : niVorig.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(4))
+                niStop.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(2)) : niPauze.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(1))
+                niAfspelen.Icon = BeldeRex.Imager.IconTools.ImageToIcon(imlPlayer.Images(0))
+            End If
         End Try
     End Sub
 
