@@ -127,8 +127,8 @@ Public Class ID3v1Tag
 
     ''' <summary>
     ''' Returns the name stored at position bytGenre in the standard genre list, for example 0 gives
-    ''' "Blues" and 17 gives "Rock". It reads only the argument, not m_bytGenre, and does not set
-    ''' m_strGenreString.
+    ''' "Blues" and 17 gives "Rock". A code past the list, such as 255 for no genre, gives "". It
+    ''' reads only the argument, not m_bytGenre, and does not set m_strGenreString.
     ''' </summary>
     Public Function GetGenreString(ByVal bytGenre As Byte) As String
         Dim strGenres() As String = New String() {"Blues", "Classic Rock", "Country", "Dance", "Disco", "Funk", "Grunge", "Hip - Hop", "Jazz", _
@@ -137,13 +137,14 @@ Public Class ID3v1Tag
             "House", "Game", "Sound Clip", "Gospel", "Noise", "AlternRock", "Bass", "Soul", "Punk", "Space", "Meditative", "Instrumental Pop", "Instrumental Rock", _
             "Ethnic", "Gothic", "Darkwave", "Techno -Industrial", "Electronic", "Pop -Folk", "Eurodance", "Dream", "Southern Rock", "Comedy", "Cult", "Gangsta", _
             "Top 40", "Christian Rap", "Pop/Funk", "Jungle", "Native American", "Cabaret", "New Wave", "Psychadelic", "Rave", "Showtunes", "Trailer", "Lo - Fi", _
-            "Tribal", "Acid Punk", "Acid Jazz", "Polka", "Retro", "Musical", "Rock & Roll", "Hard Rock", "Folk", "Folk/Rock", "National Folk", "Swing", _
+            "Tribal", "Acid Punk", "Acid Jazz", "Polka", "Retro", "Musical", "Rock & Roll", "Hard Rock", "Folk", "Folk/Rock", "National Folk", "Swing", "Fast Fusion", _
             "Bebob", "Latin", "Revival", "Celtic", "Bluegrass", "Avantgarde", "Gothic Rock", "Progressive Rock", "Psychedelic Rock", "Symphonic Rock", _
             "Slow Rock", "Big Band", "Chorus", "Easy Listening", "Acoustic", "Humour", "Speech", "Chanson", "Opera", "Chamber Music", "Sonata", "Symphony", _
             "Booty Bass", "Primus", "Porn Groove", "Satire", "Slow Jam", "Club", "Tango", "Samba", "Folklore", "Ballad", "Power Ballad", "Rhythmic Soul", _
             "Freestyle", "Duet", "Punk Rock", "Drum Solo", "A Cappella", "Euro - House", "Dance Hall", "Goa", "Drum & Bass", "Club - House", "Hardcore", _
             "Terror", "Indie", "BritPop", "Negerpunk", "Polsk Punk", "Beat", "Christian Gangsta Rap", "Heavy Metal", "Black Metal", "Crossover", _
             "Contemporary Christian", "Christian Rock", "Merengue", "Salsa", "Thrash Metal", "Anime", "JPop", "Synthpop"}
+        If bytGenre >= strGenres.Length Then Return ""
         Return strGenres(bytGenre)
     End Function
 

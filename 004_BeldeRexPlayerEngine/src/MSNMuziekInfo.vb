@@ -57,9 +57,13 @@ Public Class MSNMuziekInfo
             "\0" & Chr(0)
 
         cds.dwData = &H547
-        cds.lpData = VarPtr(sMsg)
+        ' The text and the structure stay pinned, at the address passed on, until every window
+        ' has had the message.
+        Dim pinMsg As GCHandle = GCHandle.Alloc(sMsg, GCHandleType.Pinned)
+        cds.lpData = pinMsg.AddrOfPinnedObject.ToInt32
         ' .NET strings are UTF-16, so the byte count is two per character.
         cds.cbData = (Len(sMsg) * 2)
+        Dim pinCds As GCHandle = GCHandle.Alloc(cds, GCHandleType.Pinned)
 
         ' Check number of instances
         Do
@@ -69,8 +73,10 @@ Public Class MSNMuziekInfo
             ' Yes - send it the titleinfo
             If myWindow > 0 Then _
                 SendMessage(myWindow, WM_COPYDATA, _
-                0&, VarPtr(cds))
+                0&, pinCds.AddrOfPinnedObject.ToInt32)
 
         Loop Until myWindow = 0
+        pinCds.Free()
+        pinMsg.Free()
     End Sub
 End Class

@@ -110,7 +110,7 @@ Public Class PlayList
             If Not _gebr Then Return False
             ' In shuffle mode there is a next track until every track is in the played set.
             If _shuf Then
-                If Not (Aantal = _shuffle_gespeeld.Count) Then Return True
+                If _bestanden.Except(_shuffle_gespeeld).Any() Then Return True
             Else
                 If Not (_ind = _bestanden.Count - 1) Then Return True
             End If
@@ -307,6 +307,9 @@ Public Class PlayList
     End Sub
     Public Sub NieuwePlaylist()
         _bestanden.Clear()
+        ' Nothing plays yet in the new list, and shuffle starts over.
+        _ind = -1
+        _shuffle_gespeeld.Clear()
         _best = ""
         RaiseEvent PlayListVeranderd(Me, New EventArgs)
     End Sub
@@ -418,8 +421,12 @@ Public Class PlayList
         Dim nieuw As Integer = index - 1
         'Tijdelijke string
         Dim tmp As String = _bestanden.Item(index)
-        ' The playing index follows the moved track.
-        If _ind = index Then _ind = nieuw
+        ' The playing index follows the moved track, or the playing track it swaps with.
+        If _ind = index Then
+            _ind = nieuw
+        ElseIf _ind = nieuw Then
+            _ind = index
+        End If
         _bestanden.RemoveAt(index)
         _bestanden.Insert(nieuw, tmp)
 
@@ -440,7 +447,11 @@ Public Class PlayList
         Dim nieuw As Integer = index + 1
         'Tijdelijke string
         Dim tmp As String = _bestanden.Item(index)
-        If _ind = index Then _ind = nieuw
+        If _ind = index Then
+            _ind = nieuw
+        ElseIf _ind = nieuw Then
+            _ind = index
+        End If
         ' Inserting at nieuw + 1 before removing keeps the positions valid: [A,B,C] with index 0
         ' becomes [A,B,A,C], then [B,A,C].
         _bestanden.Insert(nieuw + 1, tmp)
@@ -456,8 +467,8 @@ Public Class PlayList
     Public Function ShuffleVolgende() As String
         Try
             ' The loop below ends only because at least one track is still missing from the played
-            ' set. Verwijder removes paths from that set to keep the counts matching.
-            If Not _shuffle_gespeeld.Count = Aantal Then
+            ' set; a path listed twice counts once.
+            If _bestanden.Except(_shuffle_gespeeld).Any() Then
                 'Speel een willekeurige track af
                 _shuf = True
                 Randomize()

@@ -47,6 +47,8 @@ Public Class cdSpeler
                 Select Case value
                     Case False '[Stoppen]
                         _actief = False
+                        ' A disc track that still plays stops; a file opened since keeps playing.
+                        If Left(_wmp.URL, 5) = "wmpcd" Then _wmp.Ctlcontrols.stop()
                         ' -1 marks that no track is playing, and HuidigItemIndex returns it
                         ' after a stop.
                         _hnr = -1
@@ -229,7 +231,7 @@ Public Class cdSpeler
             Next
 
             'Als het niet het laatste nummer is, is er wel een volgende mogelijkheid
-            If positie = _wmp.cdromCollection.Item(_huidig).Playlist.count - 1 Then Return False Else Return True
+            If positie = _wmp.currentPlaylist.count - 1 Then Return False Else Return True
 
         End Get
     End Property

@@ -242,7 +242,8 @@ Public Class clPlayer
     Public Sub VolumeVenster(ByVal owner As Form, ByVal x As Integer, ByVal y As Integer)
 
         ' Each call creates a new window. Reassigning the WithEvents field means only this
-        ' newest window's events are handled.
+        ' newest window's events are handled, so an earlier window is closed first.
+        If Me.frVC IsNot Nothing AndAlso Not Me.frVC.IsDisposed Then Me.frVC.Close()
         Me.frVC = New FrmVC(Me.tl)
 
         ' The initial volume and mute values are seeded between setting doeniets on and off.
@@ -682,6 +683,8 @@ Public Class clPlayer
     Private Sub clPlayer_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
         _msn.wisMuziekInfo()
+        ' Also when the control is disposed with its form, the timer must not read the player.
+        Me.tm.Dispose()
 
     End Sub
     ' vc nieuwe Waarde

@@ -41,6 +41,16 @@ Public Class CDenVensterTests
             Assert.False(cd.KanVolgende)
             Assert.True(cd.KanVorige)
 
+            ' Stopping the CD stops the disc; a playlist item that takes over keeps playing.
+            cd.Gebruik = False
+            Assert.Equal(SpeelStatus.gestopt, pl.SpeelStatus)
+            cd.Gebruik = True
+            pl.PlayList.RijToevoegen({h.Mp3("los.mp3", "Los", frames:=400)})
+            pl.PlayList.SelectieIndex = 0
+            Assert.False(cd.Gebruik)
+            Assert.Equal(SpeelStatus.afspelend, pl.SpeelStatus)
+            cd.Gebruik = True
+
             Dim veranderd As Boolean = False
             AddHandler cd.CDSpelerVeranderd, Sub() veranderd = True
             cd.CDUitwerpen(0)
@@ -77,6 +87,19 @@ Public Class CDenVensterTests
             Assert.True(gesloten)
             Assert.False(vv.isWeergegeven)
             Assert.Equal(0, venster.Controls.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePlayersTimerStopsWhenItsFormIsDisposed()
+        Using h As New Hulp
+            Dim pl As New clPlayer(h.Taal())
+            Dim venster As New Form
+            venster.Controls.Add(pl)
+            venster.Show()
+            venster.Dispose()
+            Dim tm = DirectCast(GetType(clPlayer).GetField("_tm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pl), Timer)
+            Assert.False(tm.Enabled)
         End Using
     End Sub
 

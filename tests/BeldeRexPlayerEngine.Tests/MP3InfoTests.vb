@@ -59,5 +59,7 @@ Public Class MP3InfoTests
         Assert.Equal(28, t.Comment.Length)
         Assert.Throws(Of Exception)(Sub() t.Comment = New String("c"c, 29))
         Assert.Equal("Rock", t.GetGenreString(17))
+        Assert.Equal("Fast Fusion", t.GetGenreString(84))
+        Assert.Equal("", t.GetGenreString(255))
     End Sub
 End Class

@@ -22,11 +22,19 @@ Public Class PlayListTests
         Assert.Equal(-1, p.BeweegOmlaag("/m/x.mp3"))
         Assert.Equal({"/m/b.mp3", "/m/a.mp3", "/m/d.mp3", "/m/c.mp3"}, p.GeefLijstArray())
 
+        ' The playing track keeps its place when a neighbour moves past it.
+        p.SelectieIndex = 1
+        p.BeweegOmhoog(2)
+        Assert.Equal("/m/a.mp3", p.SelectieWaarde)
+        p.BeweegOmlaag(1)
+        Assert.Equal("/m/a.mp3", p.SelectieWaarde)
+
         p.Verwijder("/m/a.mp3")
         p.Verwijder(0)
         Assert.Equal({"/m/d.mp3", "/m/c.mp3"}, p.GeefLijstArray())
         p.NieuwePlaylist()
         Assert.Equal(0, p.Aantal)
+        Assert.Equal(-1, p.SelectieIndex)
         Assert.Equal(6, veranderd)
     End Sub
 
@@ -48,6 +56,19 @@ Public Class PlayListTests
         Assert.True(p.KanVorige)
         Assert.Equal("/m/a.mp3", p.Vorige())
         Assert.Equal({"/m/a.mp3", "/m/b.mp3", "/m/a.mp3"}, items)
+    End Sub
+
+    <Fact>
+    Public Sub ShuffleEndsOnAListWithAPathTwice()
+        Dim p As New PlayList({"/m/a.mp3", "/m/b.mp3", "/m/a.mp3"})
+        p.Shuffle = True
+        Dim gespeeld As New List(Of String) From {p.SelectieWaarde}
+        Assert.True(Task.Run(Sub()
+                                 While p.KanVolgende
+                                     gespeeld.Add(p.Volgende())
+                                 End While
+                             End Sub).Wait(5000))
+        Assert.Equal(2, gespeeld.Count)
     End Sub
 
     <Fact>
