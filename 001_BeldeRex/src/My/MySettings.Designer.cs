@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic;
-
 namespace My
 {
 [System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "9.0.0.0")]

@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using BeldeRex.Lan.Exceptions;
 using System;
 using System.Net.Sockets;
@@ -21,11 +19,8 @@ public sealed class TCPKlant
 
     private TcpClient _client;
 
-    private string _txt;
-
     public TCPKlant(string serverHost, int poort)
     {
-        _txt = "";
         _sHost = serverHost;
         _poort = poort;
     }
@@ -45,20 +40,15 @@ public sealed class TCPKlant
     /// </summary>
     public bool TestVerbinding()
     {
-        bool functionReturnValue;
         try
         {
             this.Verzend("msetest");
-            functionReturnValue = true;
+            return true;
         }
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
-            Exception e = ex;
-            functionReturnValue = false;
-            ProjectData.ClearProjectError();
+            return false;
         }
-        return functionReturnValue;
     }
 
     /// <summary> Verzend tekst naar de TCP server. </summary>
@@ -66,7 +56,7 @@ public sealed class TCPKlant
     public void Verzend(string Tekst)
     {
         // An empty string sends nothing and opens no connection.
-        if (Operators.CompareString(Tekst, "", false) != 0)
+        if (!string.IsNullOrEmpty(Tekst))
         {
             _client = new TcpClient();
             try
@@ -85,25 +75,20 @@ public sealed class TCPKlant
                     throw new KanNietSchrijvenOfLezenException();
                 }
             }
-            catch (KanNietSchrijvenOfLezenException ex)
+            catch (KanNietSchrijvenOfLezenException)
             {
-                ProjectData.SetProjectError(ex);
-                KanNietSchrijvenOfLezenException e = ex;
                 // Rethrown as is so the more general catch below does not turn it into
                 // KanNietConnectenException.
-                throw e;
+                throw;
             }
-            catch (Exception ex1)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex1);
-                Exception e1 = ex1;
                 // Any connect or write failure surfaces as KanNietConnectenException; the original
                 // exception is not passed on.
                 throw new KanNietConnectenException();
             }
             finally
             {
-                _txt = "";
                 _client.Close();
             }
         }

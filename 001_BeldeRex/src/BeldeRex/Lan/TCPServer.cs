@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using BeldeRex.Lan.Events;
 using System;
 using System.Net;
@@ -30,7 +28,7 @@ public sealed class TCPServer
 
     private bool _actief;
 
-    private Thread _l;
+    private Thread _luisterThread;
 
     public event DataOntvangenEventHandler DataOntvangen;
 
@@ -54,35 +52,25 @@ public sealed class TCPServer
 
     public static IPAddress MijnIP()
     {
-        IPAddress[] localIPs;
-        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
+        IPAddress[] localIPs = Dns.GetHostAddresses(Dns.GetHostName());
         return localIPs[0];
     }
 
     public static IPAddress[] MijnLokaleAdressen()
     {
-        IPAddress[] localIPs;
-        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
-        int j;
+        IPAddress[] localIPs = Dns.GetHostAddresses(Dns.GetHostName());
         // Starts empty so a host with no IPv4 address yields a zero-length array.
         IPAddress[] IPs = new IPAddress[0];
+        int j = 0;
+        foreach (IPAddress ip in localIPs)
         {
-            var withBlock = localIPs;
-            var enumerator = withBlock.GetEnumerator();
+            if (ip.AddressFamily == AddressFamily.InterNetwork)
             {
-                j = 0;
-                while (enumerator.MoveNext())
-                {
-                    IPAddress ip = (IPAddress)enumerator.Current;
-                    if (ip.AddressFamily == AddressFamily.InterNetwork)
-                    {
-                        // Grows by one per match; with three IPv4 addresses the array is resized
-                        // three times.
-                        Array.Resize(ref IPs, j + 1);
-                        IPs[j] = ip;
-                        j += 1;
-                    }
-                }
+                // Grows by one per match; with three IPv4 addresses the array is resized
+                // three times.
+                Array.Resize(ref IPs, j + 1);
+                IPs[j] = ip;
+                j += 1;
             }
         }
         return IPs;
@@ -90,20 +78,16 @@ public sealed class TCPServer
 
     public static string MijnIPString()
     {
-        IPAddress[] localIPs;
-        localIPs = Dns.GetHostAddresses(Dns.GetHostName());
+        IPAddress[] localIPs = Dns.GetHostAddresses(Dns.GetHostName());
         return localIPs[0].ToString();
     }
 
     public static string[] MijnIPStringArray()
     {
-        int i;
-        IPAddress[] localIPs;
-        localIPs = MijnLokaleAdressen();
+        IPAddress[] localIPs = MijnLokaleAdressen();
         // With no IPv4 address the result is one empty string, not an empty array.
         var Ips = new string[] { "" };
-        int loopTo = localIPs.Length - 1;
-        for (i = 0; i <= loopTo; i++)
+        for (int i = 0; i < localIPs.Length; i++)
         {
             Array.Resize(ref Ips, i + 1);
             Ips[i] = localIPs[i].ToString();
@@ -115,8 +99,8 @@ public sealed class TCPServer
     public void Start()
     {
         _actief = true;
-        _l = new Thread(StartLuister);
-        _l.Start();
+        _luisterThread = new Thread(StartLuister);
+        _luisterThread.Start();
     }
 
     /// <summary> Stopt de luisteren </summary>
@@ -124,7 +108,7 @@ public sealed class TCPServer
     {
         _actief = false;
         // Thread.Abort ends the thread even while it blocks in AcceptTcpClient.
-        _l.Abort();
+        _luisterThread.Abort();
         try
         {
             _listener.Stop();
@@ -132,12 +116,9 @@ public sealed class TCPServer
             // reference.
             _client.Close();
         }
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
-            Exception e = ex;
-            _l = null;
-            ProjectData.ClearProjectError();
+            _luisterThread = null;
         }
         finally
         {
@@ -160,7 +141,7 @@ public sealed class TCPServer
     /// <summary>
     /// Runs on the thread made by Start; events are raised on this thread, not the caller's.
     /// </summary>
-    protected void StartLuister()
+    private void StartLuister()
     {
         _listener = new TcpListener(_lokaalAdres, _poort);
         try
@@ -182,17 +163,15 @@ public sealed class TCPServer
                             // bytes remain zeros.
                             int gelezen = stream.Read(aBytes, 0, _client.ReceiveBufferSize);
                             // Only the received bytes are decoded.
-                            string incomming = Encoding.ASCII.GetString(aBytes, 0, gelezen);
+                            string ontvangen = Encoding.ASCII.GetString(aBytes, 0, gelezen);
                             if (DataOntvangen != null)
-                                DataOntvangen(this, new InformatieOntvangenEventArgs(incomming, aBytes));
+                                DataOntvangen(this, new InformatieOntvangenEventArgs(ontvangen, aBytes));
                         }
                     }
-                    catch (System.IO.IOException ex)
+                    catch (System.IO.IOException)
                     {
                         // A peer that resets its connection ends only that connection, not the
                         // server.
-                        ProjectData.SetProjectError(ex);
-                        ProjectData.ClearProjectError();
                     }
                     finally
                     {
@@ -202,11 +181,8 @@ public sealed class TCPServer
 
                 _listener.Stop();
             }
-            catch (SocketException ex)
+            catch (SocketException)
             {
-                ProjectData.SetProjectError(ex);
-                SocketException ea = ex;
-                ProjectData.ClearProjectError();
             }
         }
         finally

@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic;
-
 namespace BeldeRex.Lan.Events
 {
 /// <summary>
