@@ -17,9 +17,9 @@ namespace BeldeRex.Controls
         private string[] _filter = new string[] { "*.*" };
         private Image _smallFolderIcon;
         private Image _largeFolderIcon;
-        private BrowseBox.DisplayType _dt;
+        private BrowseBox.DisplayType _displayType;
         private bool _multiselect;
-        private BrowseBox.DragType _d_t;
+        private BrowseBox.DragType _dragType;
 
         [Category("Files"),
         Description("The small icon for folders (16x16 pixel)")]
@@ -158,11 +158,11 @@ namespace BeldeRex.Controls
         {
             get
             {
-                return _ohk;
+                return _upButton;
             }
             set
             {
-                _ohk = value;
+                _upButton = value;
             }
         }
         [Browsable(false)]
@@ -196,18 +196,18 @@ namespace BeldeRex.Controls
         {
             get
             {
-                return _dt;
+                return _displayType;
             }
             set
             {
                 // Returning early on an unchanged value avoids a needless reload of the folder.
-                if (_dt == value)
+                if (_displayType == value)
                 {
                     return;
                 }
                 else
                 {
-                    _dt = value;
+                    _displayType = value;
                 }
                 switch (value)
                 {
@@ -267,9 +267,9 @@ namespace BeldeRex.Controls
         public bool ScrollAutomatic
         {
             get
-            { return _a_sns; }
+            { return _scrollAutomatic; }
             set
-            { _a_sns = value; }
+            { _scrollAutomatic = value; }
         }
         [Category("File"),
         Description("Set the drag and drop settings."),
@@ -278,11 +278,11 @@ namespace BeldeRex.Controls
         {
             get
             {
-                return _d_t;
+                return _dragType;
             }
             set
             {
-                _d_t = value;
+                _dragType = value;
                 // Any drag type other than None turns on dropping for the list.
                 lv.AllowDrop = (value == BrowseBox.DragType.None) ? false : true;
             }
@@ -375,8 +375,8 @@ namespace BeldeRex.Controls
                 }
                 // Cuts the last folder name off a path ending in a backslash: "C:\a\b\" searches
                 // back from the character before the final backslash and gives "C:\a\".
-                string fstr = _path.Substring(0, _path.LastIndexOf(@"\", _path.Length - 2)) + @"\";
-                OpenFolder(fstr);
+                string parentPath = _path.Substring(0, _path.LastIndexOf(@"\", _path.Length - 2)) + @"\";
+                OpenFolder(parentPath);
             }
             catch (Exception ex)
             {
@@ -396,7 +396,7 @@ namespace BeldeRex.Controls
                     // Image 0 is always the folder icon, which the ".." entry and every folder
                     // item point to; file icons follow it.
                     _icons.Images.Clear();
-                    if (_dt == BrowseBox.DisplayType.SmallIcons | _dt == BrowseBox.DisplayType.List)
+                    if (_displayType == BrowseBox.DisplayType.SmallIcons | _displayType == BrowseBox.DisplayType.List)
                     {
                         _icons.Images.Add(_smallFolderIcon);
                     }
@@ -407,7 +407,7 @@ namespace BeldeRex.Controls
                     lv.Items.Clear();
                     // Drive roots get no ".." entry, and none is added when the up button is
                     // turned off.
-                    if ((!(path.Length == 3) & _ohk == true))
+                    if ((!(path.Length == 3) & _upButton == true))
                     {
                         lv.Items.Add("..", 0);
                     }
@@ -480,7 +480,7 @@ namespace BeldeRex.Controls
                 string[] files = System.IO.Directory.GetFiles(path, Filter[findex]);
                 foreach (string file in files)
                 {
-                    if (_dt == BrowseBox.DisplayType.LargeIcons)
+                    if (_displayType == BrowseBox.DisplayType.LargeIcons)
                     {
                         _icons.Images.Add(Imager.IconTools.GetDefaultIcon(file, Imager.IconTools.IconSize.LargeIcon));
                     }
@@ -499,8 +499,8 @@ namespace BeldeRex.Controls
         }
         private string _path = "";
         private ImageList _icons = new ImageList();
-        private bool _ohk = true;
-        private bool _a_sns = true;
+        private bool _upButton = true;
+        private bool _scrollAutomatic = true;
         private ListView lv = new ListView();
         /// <summary>
         /// The single column keeps the details view usable as a plain list with the header hidden.
@@ -515,7 +515,7 @@ namespace BeldeRex.Controls
             _icons.ImageSize = new Size(16, 16);
             lv.SmallImageList = _icons;
             lv.LargeImageList = _icons;
-            _dt = BrowseBox.DisplayType.SmallIcons;
+            _displayType = BrowseBox.DisplayType.SmallIcons;
             lv.View = View.Details;
             lv.MultiSelect = false;
             lv.ItemActivate += new EventHandler(lv_ItemActivate);
@@ -579,7 +579,7 @@ namespace BeldeRex.Controls
                         this.MultipleItemsSelected();
                     }
                 }
-                if (_a_sns)
+                if (_scrollAutomatic)
                 {
                     if (lv.SelectedItems.Count > 0)
                     {

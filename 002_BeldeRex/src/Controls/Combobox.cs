@@ -20,7 +20,7 @@ namespace BeldeRex.Controls
 
         #region Declarations
         private string _file = "";
-        private bool _add_c = true;
+        private bool _autoAddCurrent = true;
         #endregion
 
         /// <summary>
@@ -46,7 +46,7 @@ namespace BeldeRex.Controls
         public bool CanPaste { get { return Clipboard.ContainsText(); } }
 
         [Category("Behavior"), DefaultValue(true), Description("Automaticly add the current item to the list.")]
-        public bool AutoAddCurrent { get { return _add_c; } set { _add_c = value; } }
+        public bool AutoAddCurrent { get { return _autoAddCurrent; } set { _autoAddCurrent = value; } }
 
         public void OpenFile(string file)
         {
@@ -86,7 +86,7 @@ namespace BeldeRex.Controls
             try
             {
                 // The current text is appended first so the history includes the last entry.
-                if(_add_c)
+                if(_autoAddCurrent)
                     AddCurrent();
 
                 var enume = Items.GetEnumerator();

@@ -23,10 +23,10 @@ namespace BeldeRex.Controls
 		public Color BorderColor
 		{
 			get {
-				return _b_Color;
+				return _borderColor;
 			}
 			set {
-				_b_Color = value;
+				_borderColor = value;
 				Refresh();
 			}
 		}
@@ -35,10 +35,10 @@ namespace BeldeRex.Controls
 		public Color MouseHoverColor
 		{
 			get {
-				return _mh_Color;
+				return _mouseHoverColor;
 			}
 			set {
-				_mh_Color = value;
+				_mouseHoverColor = value;
 			}
 		}
 		
@@ -46,10 +46,10 @@ namespace BeldeRex.Controls
 		public Color MouseDownColor
 		{
 			get {
-				return _md_Color;
+				return _mouseDownColor;
 			}
 			set {
-				_md_Color = value;
+				_mouseDownColor = value;
 			}
 		}
 		
@@ -57,10 +57,10 @@ namespace BeldeRex.Controls
 		public Color OtherMouseDownColor
 		{
 			get {
-				return _mod_Color;
+				return _otherMouseDownColor;
 			}
 			set {
-				_mod_Color = value;
+				_otherMouseDownColor = value;
 			}
 		}
 		
@@ -68,10 +68,10 @@ namespace BeldeRex.Controls
 		public bool BorderVisible
 		{
 			get {
-				return _d_Border;
+				return _borderVisible;
 			}
 			set {
-				_d_Border = value;
+				_borderVisible = value;
 				Refresh();
 			}
 		}
@@ -95,7 +95,7 @@ namespace BeldeRex.Controls
 		public DisplayMode DisplayMode
 		{
 			get {
-				return _dm;
+				return _displayMode;
 			}
 			set {
 				// Once created, TextOnly without text or ImageOnly without an image falls back to
@@ -110,7 +110,7 @@ namespace BeldeRex.Controls
 					}
 				}
 				
-				_dm = value;
+				_displayMode = value;
 				Refresh();
 			}
 		}
@@ -119,10 +119,10 @@ namespace BeldeRex.Controls
 		public ImagePosition ImagePosition
 		{
 			get {
-				return _i_pos;
+				return _imagePosition;
 			}
 			set {
-				_i_pos = value;
+				_imagePosition = value;
 				Refresh();
 			}
 		}
@@ -131,12 +131,12 @@ namespace BeldeRex.Controls
 		public int ImageBorderPad
 		{
 			get {
-				return _image_border_pad;
+				return _imageBorderPad;
 			}
 			set {
 				// Values of 1 or less are ignored silently and the previous padding is kept.
 				if (value > 1) {
-					_image_border_pad = value;
+					_imageBorderPad = value;
 					Refresh();
 				}
 			}
@@ -148,20 +148,20 @@ namespace BeldeRex.Controls
 		public Languages Language
 		{
 			get {
-				return _lng;
+				return _language;
 			}
 			// Subscribes to NewFile so the text follows later language changes; any exception,
 			// such as a null value, is swallowed and leaves the old text.
 			set {
 				try {
 					// A language set before stops updating this button.
-					if (_lng != null) {
-						_lng.NewFile -= new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_lng_NewFile);
+					if (_language != null) {
+						_language.NewFile -= new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_language_NewFile);
 					}
-					_lng = value;
-					_lng.NewFile += new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_lng_NewFile);
-					if (_l_val != null && _l_val != "") {
-						Text = _lng.Value(_l_val);
+					_language = value;
+					_language.NewFile += new EventHandler<BeldeRex.Events.NewLanguageEventArgs>(_language_NewFile);
+					if (_languageValue != null && _languageValue != "") {
+						Text = _language.Value(_languageValue);
 					}
 				} catch {
 				}
@@ -172,21 +172,21 @@ namespace BeldeRex.Controls
 		public string LanguageValue
 		{
 			get {
-				return _l_val;
+				return _languageValue;
 			}
 			set {
-				_l_val = value;
+				_languageValue = value;
 				
-				if (_l_val != null && _l_val != "") {
+				if (_languageValue != null && _languageValue != "") {
 					// In the designer, shows the key with a % prefix, the same form
 					// Languages.Value returns for an unknown key.
 					if (this.DesignMode) {
-						Text = "%" + _l_val;
+						Text = "%" + _languageValue;
 						return;
 					} 
 					
 					if (this.Language != null) {
-						Text = this.Language.Value(_l_val);
+						Text = this.Language.Value(_languageValue);
 					}
 				}
 			}
@@ -212,8 +212,8 @@ namespace BeldeRex.Controls
 				DrawText(g);
 			}
 			
-			if (_d_Border) {
-				Pen p = new Pen(_b_Color);
+			if (_borderVisible) {
+				Pen p = new Pen(_borderColor);
 				g.DrawRectangle(p, new Rectangle(0, 0, w - 1, h - 1));
 				
 				if (this.Enabled) {
@@ -261,7 +261,7 @@ namespace BeldeRex.Controls
 				if (Image != null) {
 					int iW;
 					(iW) = _image.Width;
-					switch (_i_pos) {
+					switch (_imagePosition) {
 						case ImagePosition.AboveText:
 							// Text shifts down by half the image height, mirroring DrawImage,
 							// which shifts the image up by half the text height; together they
@@ -280,12 +280,12 @@ namespace BeldeRex.Controls
 						case ImagePosition.LeftControlBorder:
 							// Text moves right only if it would otherwise overlap the image pinned
 							// at the left border plus padding.
-							if (iW + _image_border_pad > xTxt) {
-								xTxt = iW + _image_border_pad;
+							if (iW + _imageBorderPad > xTxt) {
+								xTxt = iW + _imageBorderPad;
 							}
 							break;
 						case ImagePosition.RightControlBorder:
-							int cW = this.Width - iW - _image_border_pad;
+							int cW = this.Width - iW - _imageBorderPad;
 							float tW = xTxt + tSize.Width;
 							if (cW < tW) {
 								// Text whose right edge would run into the image pinned at the
@@ -316,7 +316,7 @@ namespace BeldeRex.Controls
 			if (this.DisplayMode == DisplayMode.Automatic | this.DisplayMode == DisplayMode.Both) {
 				// Without text the image stays centred whatever ImagePosition is set.
 				if (Text != "") {
-					switch (_i_pos) {
+					switch (_imagePosition) {
 						case ImagePosition.AboveText:
 							yImg = Convert.ToInt32(h / 2 - iHeight / 2 - tSize.Height / 2);
 							break;
@@ -330,10 +330,10 @@ namespace BeldeRex.Controls
 							xImg = xImg + Convert.ToInt32(tSize.Width / 2);
 							break;
 						case ImagePosition.LeftControlBorder:
-							xImg = _image_border_pad;
+							xImg = _imageBorderPad;
 							break;
 						case ImagePosition.RightControlBorder:
-							xImg = w - iWidth - _image_border_pad;
+							xImg = w - iWidth - _imageBorderPad;
 							break;
 					}
 				}
@@ -363,15 +363,15 @@ namespace BeldeRex.Controls
 					break;
 				case ButtonState.MouseHover:
 					// A new SolidBrush is made on every hover or press repaint.
-					b = new SolidBrush(_mh_Color);
+					b = new SolidBrush(_mouseHoverColor);
 					eigen = true;
 					break;
 				case ButtonState.MouseDefaultDown:
-					b = new SolidBrush(_md_Color);
+					b = new SolidBrush(_mouseDownColor);
 					eigen = true;
 					break;
 				case ButtonState.MouseOtherDown:
-					b = new SolidBrush(_mod_Color);
+					b = new SolidBrush(_otherMouseDownColor);
 					eigen = true;
 					break;
 			}
@@ -382,10 +382,10 @@ namespace BeldeRex.Controls
 			}
 		}
 		
-		private void _lng_NewFile(object sender, BeldeRex.Events.NewLanguageEventArgs e)
+		private void _language_NewFile(object sender, BeldeRex.Events.NewLanguageEventArgs e)
 		{
-			if (_l_val != null && _l_val != "") {
-				Text = _lng.Value(_l_val);
+			if (_languageValue != null && _languageValue != "") {
+				Text = _language.Value(_languageValue);
 			}
 		}
 		
@@ -395,19 +395,19 @@ namespace BeldeRex.Controls
 			Refresh();
 		}
 		
-		private bool _d_Border = true;
-		private Color _b_Color = Color.Black;
-		private Color _mh_Color = Color.Yellow;
-		private Color _md_Color = Color.LightGreen;
-		private Color _mod_Color = Color.Red;
+		private bool _borderVisible = true;
+		private Color _borderColor = Color.Black;
+		private Color _mouseHoverColor = Color.Yellow;
+		private Color _mouseDownColor = Color.LightGreen;
+		private Color _otherMouseDownColor = Color.Red;
 
 		private Image _image;
-		private string _l_val = "";
+		private string _languageValue = "";
 		
-		private DisplayMode _dm;
-		private ImagePosition _i_pos;
+		private DisplayMode _displayMode;
+		private ImagePosition _imagePosition;
 
-		private int _image_border_pad = 3;
-		private Languages _lng;
+		private int _imageBorderPad = 3;
+		private Languages _language;
 	}
 }

@@ -24,11 +24,11 @@ namespace BeldeRex.Controls
             SetStyle(ControlStyles.OptimizedDoubleBuffer, true);
         }
 
-        private bool _v_text = false;
-        private Color _t_color = Color.White;
-        private Color _b_k1 = Color.Green;
-        private Color _b_k2 = Color.Yellow;
-        private LinearGradientMode _g_m = LinearGradientMode.Vertical;
+        private bool _hideText = false;
+        private Color _textColor = Color.White;
+        private Color _barColor1 = Color.Green;
+        private Color _barColor2 = Color.Yellow;
+        private LinearGradientMode _gradientMode = LinearGradientMode.Vertical;
 
         protected override void OnPaint(PaintEventArgs e)
         {
@@ -39,30 +39,30 @@ namespace BeldeRex.Controls
             // paints nothing.
             if (ClientRectangle.Width == 0 || ClientRectangle.Height == 0)
                 return;
-            LinearGradientBrush backbrush = new LinearGradientBrush(ClientRectangle, _b_k1, _b_k2, _g_m);
+            LinearGradientBrush backbrush = new LinearGradientBrush(ClientRectangle, _barColor1, _barColor2, _gradientMode);
             Rectangle _Trect = new Rectangle(0, 0, ClientSize.Width, ClientSize.Height);
 
-            if (_g_m == LinearGradientMode.Vertical)
+            if (_gradientMode == LinearGradientMode.Vertical)
             {
                 g.FillRectangle(backbrush, _Trect);
                 // The origin moves near the bottom, 10 px left of centre, and the 270° rotation
                 // makes the text read bottom to top. A 30x200 bar gets its origin at (5, 190).
                 g.TranslateTransform(Convert.ToSingle(Width / 2 - 10), Height - 10);
                 g.RotateTransform(270);
-                SolidBrush fontbrush = new SolidBrush(_t_color);
+                SolidBrush fontbrush = new SolidBrush(_textColor);
                 // HideText only skips the caption. The gradient is still painted.
-                if (_v_text == false)
+                if (_hideText == false)
                     g.DrawString(Text, Font, fontbrush, 0, 0);
                 fontbrush.Dispose();
             }
-            else if (_g_m == LinearGradientMode.Horizontal)
+            else if (_gradientMode == LinearGradientMode.Horizontal)
             {
                 g.FillRectangle(backbrush, _Trect);
                 // The horizontal caption starts 5 px from the left, with its top at Height / 2 -
                 // 10. Height 30 gives Y = 5.
                 g.TranslateTransform(5, Convert.ToSingle(Height / 2 - 10));
-                SolidBrush fontbrush = new SolidBrush(_t_color);
-                if (_v_text == false)
+                SolidBrush fontbrush = new SolidBrush(_textColor);
+                if (_hideText == false)
                     g.DrawString(Text, Font, fontbrush, 0, 0);
                 fontbrush.Dispose();
             }
@@ -94,7 +94,7 @@ namespace BeldeRex.Controls
                         {
                             Width = savedHeight;
                             Height = savedWidth;
-                            _g_m = LinearGradientMode.Vertical;
+                            _gradientMode = LinearGradientMode.Vertical;
                         }
                         base.Dock = value;
                         break;
@@ -104,7 +104,7 @@ namespace BeldeRex.Controls
                         {
                             Width = savedHeight;
                             Height = savedWidth;
-                            _g_m = LinearGradientMode.Horizontal;
+                            _gradientMode = LinearGradientMode.Horizontal;
                         }
                         base.Dock = value;
                         break;
@@ -123,13 +123,13 @@ namespace BeldeRex.Controls
 
 
         [Description("The color of the text"), Category("Appearance"), DefaultValue(typeof(Color), "White")]
-        public Color TextColor { get { return _t_color; } set { _t_color = value; Refresh(); } }
+        public Color TextColor { get { return _textColor; } set { _textColor = value; Refresh(); } }
 
         [Category("Appearance"), DefaultValue(typeof(Color), "Green"), Description("The first color of the bar")]
-        public Color BarColor1 { get { return _b_k1; } set { _b_k1 = value; Refresh(); } }
+        public Color BarColor1 { get { return _barColor1; } set { _barColor1 = value; Refresh(); } }
 
         [Description("The second color of the bar"), DefaultValue(typeof(Color), "Yellow"), Category("Appearance")]
-        public Color BarColor2 { get { return _b_k2; } set { _b_k2 = value; Refresh(); } }
+        public Color BarColor2 { get { return _barColor2; } set { _barColor2 = value; Refresh(); } }
 
         /// <summary>
         /// Maps onto the gradient mode. Any mode other than Horizontal reports Vertical.
@@ -139,7 +139,7 @@ namespace BeldeRex.Controls
         {
             get
             { 
-                switch (_g_m)
+                switch (_gradientMode)
                 {
                     case LinearGradientMode.Horizontal: return Orientation.Horizontal;
                     case LinearGradientMode.Vertical: return Orientation.Vertical;
@@ -150,8 +150,8 @@ namespace BeldeRex.Controls
             {
                 switch (value)
                 {
-                    case Orientation.Horizontal: _g_m = LinearGradientMode.Horizontal; break;
-                    case Orientation.Vertical: _g_m = LinearGradientMode.Vertical; break;
+                    case Orientation.Horizontal: _gradientMode = LinearGradientMode.Horizontal; break;
+                    case Orientation.Vertical: _gradientMode = LinearGradientMode.Vertical; break;
                 }
                 Refresh();
             }
@@ -163,11 +163,11 @@ namespace BeldeRex.Controls
         {
             get
             {
-                return _v_text;
+                return _hideText;
             }
             set
             {
-                _v_text = value;
+                _hideText = value;
                 Refresh();
             }
         }

@@ -30,10 +30,10 @@ namespace BeldeRex.Controls
 
         #region Declaration
         private Orientation _orientation;
-        private XPStyle _xp_s = XPStyle.Automatic;
+        private XPStyle _windowsXPMode = XPStyle.Automatic;
         private int _whitespace = 5;
-        private Languages _lang;
-        private string _l_val = "";
+        private Languages _language;
+        private string _languageValue = "";
         #endregion
 
         #region Properties
@@ -45,26 +45,26 @@ namespace BeldeRex.Controls
         public int WhiteSpace { get { return _whitespace; } set { _whitespace = value; Refresh(); } }
 
         [Category("Appearance"), DefaultValue(typeof(XPStyle), "Automatic"), Description("Use the XP Style on the line")]
-        public XPStyle WindowsXPMode { get { return _xp_s; } set { _xp_s = value; Refresh(); } }
+        public XPStyle WindowsXPMode { get { return _windowsXPMode; } set { _windowsXPMode = value; Refresh(); } }
 
         [DefaultValue(null), Browsable(false)]
         public Languages Language
         {
             get
             {
-                return _lang;
+                return _language;
             }
             set
             {
                 try
                 {
                     // A language set before stops updating this caption.
-                    if (_lang != null)
-                        _lang.NewFile -= new EventHandler<NewLanguageEventArgs>(_lang_NewFile);
-                    _lang = value;
+                    if (_language != null)
+                        _language.NewFile -= new EventHandler<NewLanguageEventArgs>(_language_NewFile);
+                    _language = value;
                     // Subscribing to NewFile makes the caption follow when the Languages object
                     // loads another file.
-                    _lang.NewFile += new EventHandler<NewLanguageEventArgs>(_lang_NewFile);
+                    _language.NewFile += new EventHandler<NewLanguageEventArgs>(_language_NewFile);
                     setLanguage();
                 }
                 catch { }
@@ -76,20 +76,20 @@ namespace BeldeRex.Controls
         {
             get
             {
-                return _l_val;
+                return _languageValue;
             }
             set
             {
-                _l_val = value;
+                _languageValue = value;
 
                 // A null or empty key leaves Text as it is.
-                if (_l_val != null && _l_val != "")
+                if (_languageValue != null && _languageValue != "")
                 {
                     if (DesignMode)
                     {
                         // In the designer the key is shown with a leading "%" instead of being
                         // looked up.
-                        Text = "%" + _l_val;
+                        Text = "%" + _languageValue;
 
                     }
                     else 
@@ -105,15 +105,15 @@ namespace BeldeRex.Controls
 
         #endregion
 
-        private void _lang_NewFile(object sender, NewLanguageEventArgs e)
+        private void _language_NewFile(object sender, NewLanguageEventArgs e)
         {
             setLanguage();
         }
 
         private void setLanguage()
         {
-            if (_l_val != null && _l_val != "")
-                Text = _lang.Value(_l_val);
+            if (_languageValue != null && _languageValue != "")
+                Text = _language.Value(_languageValue);
         }
 
         protected override void OnTextChanged(EventArgs e)
@@ -148,7 +148,7 @@ namespace BeldeRex.Controls
             PointF _v = new PointF(startpoint.X, startpoint.Y + 1);
             PointF _v_r = new PointF(endpoint.X, endpoint.Y + 1);
  
-            switch (_xp_s)
+            switch (_windowsXPMode)
             {
                 case XPStyle.Never:
                     g.DrawLine(linePen, startpoint, endpoint);

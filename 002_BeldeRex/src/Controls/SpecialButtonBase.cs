@@ -31,7 +31,7 @@ namespace BeldeRex.Controls
 		protected bool IsDefault
 		{
 			get {
-				return _def;
+				return _isDefault;
 			}
 		}
 		
@@ -39,10 +39,10 @@ namespace BeldeRex.Controls
 		public bool OtherMouseButton
 		{
 			get {
-				return _omb;
+				return _otherMouseButton;
 			}
 			set {
-				_omb = value;
+				_otherMouseButton = value;
 			}
 		}
 		
@@ -86,16 +86,16 @@ namespace BeldeRex.Controls
 		public DialogResult DialogResult
 		{
 			get {
-				return _d_res;
+				return _dialogResult;
 			}
 			set {
-				_d_res = value;
+				_dialogResult = value;
 			}
 		}
 		
 		public void NotifyDefault(bool value)
 		{
-			_def = value;
+			_isDefault = value;
 			Refresh();
 		}
 		
@@ -151,7 +151,7 @@ namespace BeldeRex.Controls
 				_mouse = MouseState.ClickLeft;
 			} else if (e.Button == MouseButtons.Right && swapped == true) {
 				_mouse = MouseState.ClickLeft;
-			} else if (_omb) {
+			} else if (_otherMouseButton) {
 				_mouse = MouseState.ClickOther;
 			} else {
 				_mouse = MouseState.Hover;
@@ -224,8 +224,8 @@ namespace BeldeRex.Controls
 		}
 		
 		private MouseState _mouse;
-        private bool _omb;
-		private DialogResult _d_res;
-		private bool _def;
+        private bool _otherMouseButton;
+		private DialogResult _dialogResult;
+		private bool _isDefault;
 	}
 }

@@ -15,12 +15,12 @@ namespace BeldeRex.Controls
 		/// Index of the tab last hit by a mouse press or last selected. It starts at 0 and keeps
 		/// its value when a press misses every tab.
 		/// </summary>
-		private int _fti;
+		private int _focusedTabIndex;
 		private Collection<TabPage> _lockedTabs = new Collection<TabPage>();
 		private EventHandler<TabClickEventArgs> _tabClick;
 		private Point dragStartPos = Point.Empty;
 		private EventHandler<CountEventArgs> _tabAmountChanged;
-		private ContextMenuStrip _ctm;
+		private ContextMenuStrip _contextMenuStrip;
 		private EventHandler<TabMovedEventArgs> _tabMoved;
 	
 		
@@ -95,8 +95,8 @@ namespace BeldeRex.Controls
 		{
 			get
 			{
-				// Precondition: the control holds more than _fti tabs.
-				return base.TabPages[_fti];
+				// Precondition: the control holds more than _focusedTabIndex tabs.
+				return base.TabPages[_focusedTabIndex];
 			}
 		}
 		[Browsable(false)]
@@ -104,7 +104,7 @@ namespace BeldeRex.Controls
 		{
 			get
 			{
-				return _fti;
+				return _focusedTabIndex;
 			}
 		}
 		/// <summary>
@@ -142,9 +142,9 @@ namespace BeldeRex.Controls
 			{
 				try
 				{
-					// _fti can be out of range, for example -1 after SelectedIndex becomes -1. The
+					// _focusedTabIndex can be out of range, for example -1 after SelectedIndex becomes -1. The
 					// catch then reports the tab as unlocked.
-					if(_lockedTabs.IndexOf(this.TabPages[_fti]) != -1)
+					if(_lockedTabs.IndexOf(this.TabPages[_focusedTabIndex]) != -1)
 					{
 						return true;
 					}
@@ -160,18 +160,18 @@ namespace BeldeRex.Controls
 			}
 			set
 			{
-				// Skipped in the designer and when there are no tabs, so TabPages[_fti] is only
+				// Skipped in the designer and when there are no tabs, so TabPages[_focusedTabIndex] is only
 				// read when a page exists.
 				if(!this.DesignMode && (this.TabPages.Count > 0))
 				{
 					// Checking the current state keeps the page from being added twice.
 					if(value && !LockFocusedTab)
 					{
-						_lockedTabs.Add(TabPages[_fti]);
+						_lockedTabs.Add(TabPages[_focusedTabIndex]);
 					}
 					else if(!value)
 					{
-						_lockedTabs.Remove(TabPages[_fti]);
+						_lockedTabs.Remove(TabPages[_focusedTabIndex]);
 					}
 				}
 			}
@@ -279,12 +279,12 @@ namespace BeldeRex.Controls
 			// through the right-click handling in MouseDown.
 			get
 			{
-				return _ctm;
+				return _contextMenuStrip;
 			}
 			
 			set
 			{
-				_ctm = value;
+				_contextMenuStrip = value;
 			}
 		}
 
@@ -297,21 +297,21 @@ namespace BeldeRex.Controls
 			{
 				if(this.GetTabRect(i).Contains(e.X, e.Y))
 				{
-					this._fti = i;
+					this._focusedTabIndex = i;
 					break;
 				}
 			}
 			
 			//Fire stuff
-			if(e.Button == MouseButtons.Right && _ctm != null)
+			if(e.Button == MouseButtons.Right && _contextMenuStrip != null)
 			{
-				_ctm.Show(this, e.Location);
+				_contextMenuStrip.Show(this, e.Location);
 			}
 			
 			if(_tabClick != null)
 			{
-				// If the press missed every tab, the reported index is the previous _fti.
-				_tabClick(sender, new TabClickEventArgs(e.Button, e.Clicks, e.X, e.Y, _fti));
+				// If the press missed every tab, the reported index is the previous _focusedTabIndex.
+				_tabClick(sender, new TabClickEventArgs(e.Button, e.Clicks, e.X, e.Y, _focusedTabIndex));
 			}
 		}
 		
@@ -336,8 +336,8 @@ namespace BeldeRex.Controls
 		
 		private void TabControl_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
-			// Keeps _fti in step with selection made by keyboard or code, not only by mouse.
-			this._fti = this.SelectedIndex;
+			// Keeps _focusedTabIndex in step with selection made by keyboard or code, not only by mouse.
+			this._focusedTabIndex = this.SelectedIndex;
 		}
 		
 		#region "Designer Code"

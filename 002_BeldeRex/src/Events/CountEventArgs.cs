@@ -7,15 +7,15 @@ namespace BeldeRex.Events
     /// </summary>
     public class CountEventArgs : EventArgs
     {
-        private int _nc;
+        private int _newCount;
 
-        public CountEventArgs(int nc)
+        public CountEventArgs(int newCount)
         {
-            _nc = nc;
+            _newCount = newCount;
         }
         public int NewCount
         {
-            get { return _nc; }
+            get { return _newCount; }
         }
 
     }

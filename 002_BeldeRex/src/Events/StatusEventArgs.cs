@@ -11,9 +11,9 @@ namespace BeldeRex.Events
 
         public bool Busy { get { return _busy; } }
 
-        public StatusEventArgs(bool bsuy)
+        public StatusEventArgs(bool busy)
         {
-            _busy = bsuy;
+            _busy = busy;
         }
     }
 }

@@ -15,28 +15,28 @@ namespace BeldeRex.Events
         private int _clicks;
         private int _x;
         private int _y;
-        private int _ti;
+        private int _tabIndex;
         #endregion
         #region "Constructors"
-        public TabClickEventArgs(MouseButtons button, int clicks, int x, int y, int ti)
+        public TabClickEventArgs(MouseButtons button, int clicks, int x, int y, int tabIndex)
         {
             _button = button;
             _clicks = clicks;
             _x = x;
             _y = y;
-            _ti = ti;
+            _tabIndex = tabIndex;
         }
         /// <summary>
         /// Same as the other constructor; the point is split into X and Y so both overloads store
         /// the same fields.
         /// </summary>
-        public TabClickEventArgs(MouseButtons button, int clicks, Point point, int ti)
+        public TabClickEventArgs(MouseButtons button, int clicks, Point point, int tabIndex)
         {
             _button = button;
             _clicks = clicks;
             _x = point.X;
             _y = point.Y;
-            _ti = ti;
+            _tabIndex = tabIndex;
         }
         #endregion
         #region "Properties"
@@ -84,7 +84,7 @@ namespace BeldeRex.Events
         { 
             get 
             { 
-                return _ti; 
+                return _tabIndex; 
             }
         }
         #endregion

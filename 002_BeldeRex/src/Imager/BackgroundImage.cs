@@ -13,38 +13,38 @@ namespace BeldeRex.Imager
         /// </summary>
         [DllImport("user32", EntryPoint = "SystemParametersInfoA", CharSet = CharSet.Ansi, ExactSpelling = true, SetLastError = true)]
         private static extern int SystemParametersInfo(int uAction, int uParam, string lpvParam, int fuWinIni);
-        private Image p_afb;
-        private string p_bo; // The FileName of the bitmap
+        private Image _image;
+        private string _newFile; // The FileName of the bitmap
         /// <summary>
         /// The constructors overwrite this default with programFolder.
         /// </summary>
-        private string i_map = AppDomain.CurrentDomain.BaseDirectory;	// The imagemap for saving the background
+        private string _imageFolder = AppDomain.CurrentDomain.BaseDirectory;	// The imagemap for saving the background
         private const int SPIF_SENDWININICHANGE = 2;
         private const int SPIF_UPDATEINIFILE = 1;
         private const int SPI_SETDESKWALLPAPER = 20;
        
         public BackgroundImage(string programFolder, string newFile)
         {
-            i_map = programFolder;
-            p_bo = newFile;
+            _imageFolder = programFolder;
+            _newFile = newFile;
         }
         public BackgroundImage(string programFolder, string newFile, Image image) : this(programFolder,newFile)
         {
             // The image is cloned so the caller may dispose its own image.
-            p_afb = (Image)image.Clone();                                             
+            _image = (Image)image.Clone();                                             
         }
         /// <summary>
         /// The Background Image
         /// </summary>
-        public Image Image{ get{return p_afb;} set{p_afb = (Image)value.Clone();}}
+        public Image Image{ get{return _image;} set{_image = (Image)value.Clone();}}
         /// <summary>
         /// The location of the background image.
         /// </summary>
-        public string ImageFolder{ get{return i_map;} set{i_map = value;}}
+        public string ImageFolder{ get{return _imageFolder;} set{_imageFolder = value;}}
         /// <summary>
         /// The filename of the background image.
         /// </summary>
-        public string NewFile {get{return p_bo;} set{p_bo = value;}}
+        public string NewFile {get{return _newFile;} set{_newFile = value;}}
         /// <summary>
         /// Set the Background of Windows using a file.
         /// </summary>
@@ -53,9 +53,9 @@ namespace BeldeRex.Imager
             try{
                 // The file is read into a copy, so it is not kept locked; the previous image is
                 // released.
-                if (p_afb != null) p_afb.Dispose();
+                if (_image != null) _image.Dispose();
                 using (Image bron = Image.FromFile(file))
-                    p_afb = new Bitmap(bron);
+                    _image = new Bitmap(bron);
                 return WindowsBackground();
             }catch(Exception ex){throw ex;}
         }
@@ -70,7 +70,7 @@ namespace BeldeRex.Imager
                 // The folder and name are joined without a separator, so ImageFolder must end with
                 // one, as in "C:\pics\" + "bg.bmp". The file is written as BMP whatever its
                 // extension.
-                p_afb.Save(this.ImageFolder + this.NewFile, ImageFormat.Bmp);
+                _image.Save(this.ImageFolder + this.NewFile, ImageFormat.Bmp);
                 // The flags store the wallpaper in the user profile and broadcast the change. A
                 // nonzero result means success.
                 return SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, this.ImageFolder + this.NewFile, (SPIF_UPDATEINIFILE | SPIF_SENDWININICHANGE));

@@ -19,12 +19,12 @@ namespace BeldeRex.MLI
 		private string _folder = "Languages";
 		private string _appName = "";
 		private string _extention = ".msel";
-		private string m_file;
+		private string _file;
 		
 		private Collection<string> keys;
 		private Collection<string> texts;
 		
-		private Collection<ReplaceRule> rrs;
+		private Collection<ReplaceRule> _replaceRules;
 		
 		private string appPath;
 		#endregion
@@ -34,7 +34,7 @@ namespace BeldeRex.MLI
 		{
 			keys = new Collection<string>();
 			texts = new Collection<string>();
-			rrs = new Collection<ReplaceRule>();
+			_replaceRules = new Collection<ReplaceRule>();
 			// Ensures appPath ends with a backslash so Folder can append the folder name directly.
 			if (!AppPath.EndsWith(slash)) {
 				appPath = AppPath + slash;
@@ -89,12 +89,12 @@ namespace BeldeRex.MLI
 		public string File
 		{
 			get {
-				return m_file;
+				return _file;
 			}
 			set {
 				// Loads the file before raising NewFile, so handlers that call Value already see
 				// the new texts.
-				m_file = value;
+				_file = value;
 				Load();
 				
 				if (NewFile != null) {
@@ -116,7 +116,7 @@ namespace BeldeRex.MLI
 		public string Current
 		{
 			get {
-				string tempFile = m_file;
+				string tempFile = _file;
 				// Strips Folder, the separator and the extension; assumes the file is directly
 				// inside Folder, e.g. Folder\English.msel gives "English".
 				tempFile = tempFile.Substring(Folder.Length + 1);
@@ -165,79 +165,79 @@ namespace BeldeRex.MLI
 			keys.Clear();
 			texts.Clear();
 			
-			string tmpS;
+			string line;
 			
 			do {
-				string[] skv = new string[2];
-				tmpS = t.ReadLine();
+				string[] keyAndText = new string[2];
+				line = t.ReadLine();
 				
 				try {
-					if (tmpS.StartsWith("//") == false) {
-						if (tmpS == "") {
+					if (line.StartsWith("//") == false) {
+						if (line == "") {
 							// An empty line ends reading, as does a null from end of file or a
-							// line with no ';', since each throws into the catch that sets tmpS to
+							// line with no ';', since each throws into the catch that sets line to
 							// "".
 							throw new Exception();
 						}
-						if (tmpS.Contains("//")) {
+						if (line.Contains("//")) {
 							// Drops a trailing // comment together with the character in front of
 							// it; if // is the first character the line was already skipped.
-							tmpS = tmpS.Remove(tmpS.IndexOf("//") - 1);
+							line = line.Remove(line.IndexOf("//") - 1);
 						}
 						// Splits at the first ';' only, so the text itself may contain ';'; keys
 						// are stored lower-case to match Value's lookup.
-						skv = tmpS.Split(new char[] { Convert.ToChar(";") }, 2);
-						keys.Add(skv[0].ToLower());
-						texts.Add(skv[1]);
+						keyAndText = line.Split(new char[] { ';' }, 2);
+						keys.Add(keyAndText[0].ToLower());
+						texts.Add(keyAndText[1]);
 					}
 				} catch {
-                    tmpS = "";
+                    line = "";
                 }
-			} while (tmpS != "");
+			} while (line != "");
 			
 			t.Close();
 		}
 
 		public void AddReplaceRule(string replace, string with)
 		{
-			rrs.Add(new ReplaceRule(replace, with));
+			_replaceRules.Add(new ReplaceRule(replace, with));
 		}
 		
 		public void AddReplaceRule(ReplaceRule rule)
 		{
 			// Rules are structs, so Contains matches equal Replace and With values and identical
 			// rules are added once; the string overload above does not check.
-			if (!rrs.Contains(rule)) {
-				rrs.Add(rule);
+			if (!_replaceRules.Contains(rule)) {
+				_replaceRules.Add(rule);
 			}
 		}
 		
 		public void AddReplaceRules(Collection<ReplaceRule> rules)
 		{
 			foreach (ReplaceRule rule in rules) {
-				if (!rrs.Contains(rule)) {
-					rrs.Add(rule);
+				if (!_replaceRules.Contains(rule)) {
+					_replaceRules.Add(rule);
 				}
 			}
 		}
 		
 		public void RemoveReplaceRule(string replace)
 		{
-			for (int i = rrs.Count - 1; i >= 0; i--) {
-				if (rrs[i].Replace == replace) {
-					rrs.RemoveAt(i);
+			for (int i = _replaceRules.Count - 1; i >= 0; i--) {
+				if (_replaceRules[i].Replace == replace) {
+					_replaceRules.RemoveAt(i);
 				}
 			}
 		}
 		
 		public void RemoveReplaceRule(ReplaceRule rule)
 		{
-			rrs.Remove(rule);
+			_replaceRules.Remove(rule);
 		}
 		
 		public void RemoveAlleReplaceRules()
 		{
-			rrs.Clear();
+			_replaceRules.Clear();
 		}
 
 		public string Value(string variable)
@@ -252,10 +252,10 @@ namespace BeldeRex.MLI
 				// plus the key.
 				string txt=texts[keys.IndexOf(variable.ToLower())];
 				
-				if (rrs.Count > 0 & !dontReplace) {
+				if (_replaceRules.Count > 0 & !dontReplace) {
 					// Rules run in insertion order, each on the previous result, so a later rule
 					// can rewrite text produced by an earlier one.
-					foreach (ReplaceRule rr in rrs) {
+					foreach (ReplaceRule rr in _replaceRules) {
 						txt = txt.Replace(rr.Replace, rr.With);
 					}
 				}

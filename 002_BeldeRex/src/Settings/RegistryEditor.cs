@@ -214,7 +214,7 @@ namespace BeldeRex.Settings
         private string _name;
         private string _text;
         private string _cmd;
-        private bool _idf;
+        private bool _isDefault;
 
         public string Name
         {
@@ -253,11 +253,11 @@ namespace BeldeRex.Settings
         {
             get
             {
-                return _idf;
+                return _isDefault;
             }
             set
             {
-                _idf = value;
+                _isDefault = value;
             }
         }
         public Command(string name, string text, string cmd, bool isDefault)
@@ -265,7 +265,7 @@ namespace BeldeRex.Settings
             _name = name;
             _text = text;
             _cmd = cmd;
-            _idf = isDefault;
+            _isDefault = isDefault;
         }
     }
 }

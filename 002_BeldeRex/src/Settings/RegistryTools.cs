@@ -9,7 +9,7 @@ namespace BeldeRex.Settings
     /// </summary>
     public class RegistryTools
     {
-        private const string r_pad = @"SOFTWARE\Microsoft\Windows\CurrentVersion\Run";
+        private const string runKeyPath = @"SOFTWARE\Microsoft\Windows\CurrentVersion\Run";
 
         private RegistryEditor reg;
 
@@ -152,7 +152,7 @@ namespace BeldeRex.Settings
                         uL = RegistryType.LocalMachine;
                         break;
                 }
-                reg.SaveSetting(uL, r_pad, name, path);
+                reg.SaveSetting(uL, runKeyPath, name, path);
             }
             catch
             {
@@ -178,7 +178,7 @@ namespace BeldeRex.Settings
                         break;
                 }
                 // An entry with an empty string as its value counts as absent.
-                return ((string)reg.GetSetting(uL, r_pad, name, "") == "") ? false : true;
+                return ((string)reg.GetSetting(uL, runKeyPath, name, "") == "") ? false : true;
             }
             catch
             {
@@ -205,7 +205,7 @@ namespace BeldeRex.Settings
                         break;
                 }
                 // Deletes only the named value; errors are ignored.
-                reg.RemoveSetting(uL, r_pad, "", name, false);
+                reg.RemoveSetting(uL, runKeyPath, "", name, false);
             }
             catch
             {

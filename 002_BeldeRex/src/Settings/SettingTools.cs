@@ -14,12 +14,12 @@ namespace BeldeRex.Settings
         /// <summary>
         /// This collection holds the settings!
         /// </summary>
-        private Collection<Setting> _set_col;
+        private Collection<Setting> _settings;
         /// <summary>
         /// Other users' settings are only kept for round-tripping. The indexers and
         /// GetIndexFromName never search them.
         /// </summary>
-        private Collection<Setting> _ou_set_col;
+        private Collection<Setting> _otherUsersSettings;
      
         /// <summary>
         /// This event is raised when the setting is changed using the "Setting" class.
@@ -29,8 +29,8 @@ namespace BeldeRex.Settings
 
         public SettingTools()
         {
-            _set_col = new Collection<Setting>();
-            _ou_set_col = new Collection<Setting>();
+            _settings = new Collection<Setting>();
+            _otherUsersSettings = new Collection<Setting>();
         }
 
         /// <summary>
@@ -66,7 +66,7 @@ namespace BeldeRex.Settings
             index = this.GetIndexFromName(name);
             if (index != -1)
             {
-                _set_col[index].setting = setting;
+                _settings[index].setting = setting;
                 return;
             }
 
@@ -79,7 +79,7 @@ namespace BeldeRex.Settings
                 user = this.User();
 
             Setting s = new Setting(name, setting, user);
-            _set_col.Add(s);
+            _settings.Add(s);
             // Wiring the event lets changes through Setting.setting surface as SettingChanged.
             s.SettingChanged += new EventHandler(SetChanged);
         }
@@ -97,12 +97,12 @@ namespace BeldeRex.Settings
         {
             // An unknown name gives index -1, and RemoveAt then throws
             // ArgumentOutOfRangeException.
-            _set_col.RemoveAt(this.GetIndexFromName(name));
+            _settings.RemoveAt(this.GetIndexFromName(name));
         }
 
         public void RemoveItem(Setting item)
         {
-            _set_col.Remove(item);
+            _settings.Remove(item);
         }
         
         /// <summary>
@@ -111,32 +111,32 @@ namespace BeldeRex.Settings
         /// <param name="index"></param>
         public void RemoveItem(int index)
         {
-            _set_col.RemoveAt(index);
+            _settings.RemoveAt(index);
         }
 
         public void RemoveOtherUserSettings()
         {
-            _ou_set_col.Clear();
+            _otherUsersSettings.Clear();
         }
 
         public void RemoveSettingsOfUser(string user)
         {
             // Iterating backwards keeps RemoveAt from skipping the item that shifts into the freed
             // slot.
-            for (int i = _ou_set_col.Count - 1; i >= 0; i--)
+            for (int i = _otherUsersSettings.Count - 1; i >= 0; i--)
             {
-                if(_ou_set_col[i].User == user)
+                if(_otherUsersSettings[i].User == user)
                 {
-                    _ou_set_col.RemoveAt(i);
+                    _otherUsersSettings.RemoveAt(i);
                 }
             }
         }
 
         public void RemoveAll(bool inc_ou)
         {
-            _set_col.Clear();
+            _settings.Clear();
             if (inc_ou == true)
-                _ou_set_col.Clear();
+                _otherUsersSettings.Clear();
         }
 
         /// <summary>
@@ -144,13 +144,13 @@ namespace BeldeRex.Settings
         /// </summary>
         public int GetIndexFromName(string name)
         {
-            var items = _set_col.GetEnumerator();
+            var items = _settings.GetEnumerator();
 
             while (items.MoveNext())
             {
                 if (items.Current.Name == name)
                 {
-                    return _set_col.IndexOf(items.Current);
+                    return _settings.IndexOf(items.Current);
                 }
             }
 
@@ -161,7 +161,7 @@ namespace BeldeRex.Settings
         /// Get an item string out of the collection.
         /// </summary>
         /// <param name="index"></param>
-        public Setting this[int index] { get { return _set_col[index]; } set { _set_col[index] = value; } }
+        public Setting this[int index] { get { return _settings[index]; } set { _settings[index] = value; } }
         /// <summary>
         /// Get an item string out of the collection.
         /// </summary>
@@ -171,7 +171,7 @@ namespace BeldeRex.Settings
         /// Get an item string out of the collection.
         /// </summary>
         /// <param name="index"></param>
-        public Setting this[string name, object Default] { get { return this[name, Default,false]; } set { _set_col[this.GetIndexFromName(name)] = value; } }
+        public Setting this[string name, object Default] { get { return this[name, Default,false]; } set { _settings[this.GetIndexFromName(name)] = value; } }
         /// <summary>
         /// Get an item string out of the collection.
         /// </summary>
@@ -186,7 +186,7 @@ namespace BeldeRex.Settings
                 {
                     // An unknown name gives index -1, and the resulting exception leads to the
                     // default handling below.
-                    return _set_col[this.GetIndexFromName(name)];
+                    return _settings[this.GetIndexFromName(name)];
                 }
                 catch
                 {
@@ -202,12 +202,12 @@ namespace BeldeRex.Settings
 
                     Setting set = new Setting(name, Default, user);
 
-                    _set_col.Add(set);
+                    _settings.Add(set);
                     set.SettingChanged += new EventHandler(SetChanged);
                     return set;
                 }
             }
-            set { _set_col[this.GetIndexFromName(name)] = value; }
+            set { _settings[this.GetIndexFromName(name)] = value; }
         }
 
         /// <summary>
@@ -228,8 +228,8 @@ namespace BeldeRex.Settings
             // "Width;640;System.Int32;app". The existing file is overwritten.
             using (StreamWriter sw = new StreamWriter(_file))
             {
-                var Settingsenum = _set_col.GetEnumerator();
-                var OtherUsersenum = _ou_set_col.GetEnumerator();
+                var Settingsenum = _settings.GetEnumerator();
+                var OtherUsersenum = _otherUsersSettings.GetEnumerator();
 
                 // Other users are written first. Read routes every line by its user field, so order
                 // does not matter.
@@ -266,8 +266,8 @@ namespace BeldeRex.Settings
         {
             // Read replaces everything in memory. A line with fewer than four fields may throw.
             // The user is the last field, so a value may hold semicolons.
-            _set_col.Clear();
-            _ou_set_col.Clear();
+            _settings.Clear();
+            _otherUsersSettings.Clear();
             StreamReader sr = new StreamReader(_file);
             try
             {
@@ -280,18 +280,18 @@ namespace BeldeRex.Settings
                     if (strings[strings.Length - 1] == "app")
                     {
                         Setting s = new Setting(openstring);
-                        _set_col.Add(s);
+                        _settings.Add(s);
                         s.SettingChanged += new EventHandler(SetChanged);
                     }
                     else if (strings[strings.Length - 1] == User())
                     {
                         Setting s = new Setting(openstring);
-                        _set_col.Add(s);
+                        _settings.Add(s);
                         s.SettingChanged += new EventHandler(SetChanged);
                     }
                     else
                     {
-                        _ou_set_col.Add(new Setting(openstring));
+                        _otherUsersSettings.Add(new Setting(openstring));
                     }
                 }
             }
@@ -318,7 +318,7 @@ namespace BeldeRex.Settings
         {
             // Lists each user once, in order of first appearance.
             Collection<string> users = new Collection<string>();
-            var enumerating = _ou_set_col.GetEnumerator();
+            var enumerating = _otherUsersSettings.GetEnumerator();
             while(enumerating.MoveNext())
             {
                 string user = enumerating.Current.User;
