@@ -343,26 +343,25 @@ Public Class PlayList
         ' index.
         If _bestanden.IndexOf(bestand) = -1 Then
             _bestanden.Add(bestand)
-            Dim ii As Integer = _bestanden.IndexOf(bestand)
+            Dim index As Integer = _bestanden.IndexOf(bestand)
             RaiseEvent PlayListVeranderd(Me, New EventArgs)
-            Return ii
+            Return index
         Else
 
         End If
     End Function
 
     Public Sub RijToevoegen(ByVal bestanden As String())
-        Dim ii As Integer = 0
-        Dim iii As Integer = 0
+        Dim toegevoegd As Integer = 0
         For i As Integer = 0 To bestanden.Length - 1
             If _bestanden.IndexOf(bestanden(i)) = -1 Then
                 '    'niet reeds toegevoegd
                 _bestanden.Add(bestanden(i))
-                iii += 1
+                toegevoegd += 1
             End If
         Next
         ' Raises PlayListVeranderd only if at least one new path was added.
-        If iii > 0 Then
+        If toegevoegd > 0 Then
             RaiseEvent PlayListVeranderd(Me, New EventArgs())
         End If
     End Sub

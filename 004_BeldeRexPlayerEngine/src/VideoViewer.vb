@@ -8,7 +8,7 @@ Public Class VideoViewer
     Private _pl As clPlayer
     Private _icon As Icon
     Private WithEvents wmp As AxWMPLib.AxWindowsMediaPlayer
-    Private WithEvents tpmst As Settings.Setting
+    Private WithEvents topMostSetting As Settings.Setting
 
     ''' <summary>Geeft weer als het videovenster zichtbaar is voor MSEPlayer</summary>
     Public ReadOnly Property isWeergegeven() As Boolean
@@ -27,12 +27,12 @@ Public Class VideoViewer
     ''' <param name="pl">De mediaplayer waaraan de videoviewer wordt gekoppeld</param>
     ''' <param name="tl">Stelt taalbestanden ter beschikking via de VideoViewer klasse</param>
     ''' <param name="icon">Het icoon dat aan het venster gegeven wordt</param>
-    Public Sub New(ByVal pl As clPlayer, ByVal tl As Languages, ByVal icon As Icon, ByVal tpmst As Settings.Setting)
+    Public Sub New(ByVal pl As clPlayer, ByVal tl As Languages, ByVal icon As Icon, ByVal topMostSetting As Settings.Setting)
         _pl = pl
         _tl = tl
         _icon = icon
         wmp = pl.MediaPlayer
-        Me.tpmst = tpmst
+        Me.topMostSetting = topMostSetting
     End Sub
 
     '''<summary>Start een venster voor de videoweergave van MSEPlayer</summary>
@@ -48,7 +48,7 @@ Public Class VideoViewer
             ' The same player control moves into each new window, since a control has only one
             ' parent at a time.
             _frm_video.Controls.Add(_pl.MediaPlayer)
-            _frm_video.TopMost = tpmst.GetBoolean
+            _frm_video.TopMost = topMostSetting.GetBoolean
             _frm_video.Show()
             _pl.MediaPlayer.uiMode = "none"
             _pl.MediaPlayer.enableContextMenu = False
@@ -77,11 +77,11 @@ Public Class VideoViewer
         End If
     End Sub
 
-    Private Sub tpmst_SettingChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tpmst.SettingChanged
+    Private Sub topMostSetting_SettingChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles topMostSetting.SettingChanged
         ' The setting can change before a window exists; an open window takes the new value at
         ' once.
         If _frm_video IsNot Nothing Then
-            _frm_video.TopMost = tpmst.GetBoolean
+            _frm_video.TopMost = topMostSetting.GetBoolean
         End If
     End Sub
 

@@ -6,13 +6,13 @@ Imports System.Collections.Specialized
 ''' </summary>
 Public Class cdSpeler
     ''' <summary>
-    ''' The fields below hold the playback state. _huidig is the selected drive index. _hnr is
+    ''' The fields below hold the playback state. _huidigStation is the selected drive index. _huidigNummer is
     ''' the track index, which is -1 when not playing. _plst is the playlist captured at start.
     ''' </summary>
     Private WithEvents _wmp As AxWMPLib.AxWindowsMediaPlayer
     Private _tl As BeldeRex.MLI.Languages
-    Private _huidig As Integer = 0 'Station
-    Private _hnr As Integer = -1 'Nummer
+    Private _huidigStation As Integer = 0 'Station
+    Private _huidigNummer As Integer = -1 'Nummer
     Private _actief As Boolean = False
     ''' <summary>
     ''' This is kept apart from currentPlaylist so that track changes can be looked up in the
@@ -51,7 +51,7 @@ Public Class cdSpeler
                         If Left(_wmp.URL, 5) = "wmpcd" Then _wmp.Ctlcontrols.stop()
                         ' -1 marks that no track is playing, and HuidigItemIndex returns it
                         ' after a stop.
-                        _hnr = -1
+                        _huidigNummer = -1
                         RaiseEvent StopCDSPeler()
                     Case True '[Starten]
                         ' Playback starts at the first track only when the selected drive has
@@ -91,7 +91,7 @@ Public Class cdSpeler
     Public Sub SelecteerStation(ByVal index As Integer)
         ' The new drive is used by the next parameterless KrijgPlaylist call, and by the next
         ' StartAfspelen call made while not playing.
-        _huidig = index
+        _huidigStation = index
     End Sub
 
     ''' <summary>
@@ -118,7 +118,7 @@ Public Class cdSpeler
     ''' </summary>
     ''' <returns>De afspeellijst.</returns>
     Public Function KrijgPlaylist() As StringCollection
-        Return KrijgPlaylist(_huidig)
+        Return KrijgPlaylist(_huidigStation)
     End Function
 
     ''' <summary>
@@ -158,16 +158,16 @@ Public Class cdSpeler
         If _actief = False Then
             ' The drive playlist is loaded only when not yet playing, so a drive selected
             ' during playback takes effect only after a stop.
-            _wmp.currentPlaylist = _wmp.cdromCollection.Item(_huidig).Playlist
+            _wmp.currentPlaylist = _wmp.cdromCollection.Item(_huidigStation).Playlist
             ' _wmp_PlayStateChange searches _plst, so it must be set before _actief becomes
             ' True.
-            _plst = _wmp.cdromCollection.Item(_huidig).Playlist
+            _plst = _wmp.cdromCollection.Item(_huidigStation).Playlist
         End If
 
         'Start het afspelen van de track
         _wmp.Ctlcontrols.playItem(_wmp.currentPlaylist(track))
         ' track is zero-based and must lie within the loaded playlist.
-        _hnr = track
+        _huidigNummer = track
         _actief = True
 
         ' This event is raised on every call, including when jumping to another track during
@@ -183,7 +183,7 @@ Public Class cdSpeler
     Public ReadOnly Property HuidigItemIndex() As Integer
         Get
             ' This is -1 before the first start and after a stop.
-            Return _hnr
+            Return _huidigNummer
         End Get
     End Property
 
@@ -193,7 +193,7 @@ Public Class cdSpeler
     ''' <returns>De index van het kanaal.</returns>
     Public ReadOnly Property HuidigStationIndex() As Integer
         Get
-            Return _huidig
+            Return _huidigStation
         End Get
     End Property
 
@@ -240,7 +240,7 @@ Public Class cdSpeler
     ''' Gaat terug naar het vorige nummer.
     ''' </summary>
     Public Sub Vorige()
-        ' _hnr is not changed here. It follows once the control reports the transition to
+        ' _huidigNummer is not changed here. It follows once the control reports the transition to
         ' _wmp_PlayStateChange.
         _wmp.Ctlcontrols.previous()
     End Sub
@@ -249,7 +249,7 @@ Public Class cdSpeler
     ''' Gaat verder naar het volgende nummer.
     ''' </summary>
     Public Sub Volgende()
-        ' As with Vorige, _hnr and AnderItem are updated only through _wmp_PlayStateChange.
+        ' As with Vorige, _huidigNummer and AnderItem are updated only through _wmp_PlayStateChange.
         _wmp.Ctlcontrols.next()
     End Sub
 
@@ -283,7 +283,7 @@ Public Class cdSpeler
                 With _wmp.currentMedia
                     If .isIdentical(_plst(loper)) Then
                         'Lidobject instellen
-                        _hnr = loper
+                        _huidigNummer = loper
                         'Gebeurtenis uitlokken
                         RaiseEvent AnderItem()
                     End If

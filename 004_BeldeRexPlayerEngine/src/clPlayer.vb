@@ -25,7 +25,7 @@ Public Class clPlayer
     ''' Set after a track ended and the playlist advanced. The 100 ms timer then calls Afspelen
     ''' until playback runs. Any Functie call clears it again.
     ''' </summary>
-    Private _vol As Boolean
+    Private _volgendeAfspelen As Boolean
 
 #End Region
 
@@ -44,7 +44,7 @@ Public Class clPlayer
 
         MyBase.New()
 
-        _vol = False
+        _volgendeAfspelen = False
         _msn = New MSNMuziekInfo
 
         ' Must run before cdSpeler is built below, because cdSpeler receives the wmp instance
@@ -227,7 +227,7 @@ Public Class clPlayer
 
             ' Clears the auto-play flag after every command. If a command throws first, the
             ' flag stays set and the timer tries again on its next tick.
-            _vol = False
+            _volgendeAfspelen = False
 
         Catch ex As Exception
 
@@ -336,12 +336,12 @@ Public Class clPlayer
         Get
 
             Try
-                Dim tm As String = Me.wmp.Ctlcontrols.currentPositionString
+                Dim positie As String = Me.wmp.Ctlcontrols.currentPositionString
 
                 ' An empty position string is treated as a failure so callers get "00:00".
-                If tm = "" Then Throw New Exception
+                If positie = "" Then Throw New Exception
 
-                Return tm
+                Return positie
             Catch ex As Exception
                 Return "00:00"
             End Try
@@ -427,21 +427,21 @@ Public Class clPlayer
             Return wmp.settings.volume
         End Get
         Set(ByVal Value As Integer)
-            Dim bal As Integer
+            Dim nieuwVolume As Integer
 
             ' Clamps to 0..100, so -5 gives 0 and 150 gives 100. The event carries the clamped
             ' value and fires even when nothing changed.
             If Value < 1 Then
-                bal = 0
+                nieuwVolume = 0
             ElseIf Value >= 100 Then
-                bal = 100
+                nieuwVolume = 100
             Else
-                bal = Value
+                nieuwVolume = Value
             End If
 
-            Me.wmp.settings.volume = bal
+            Me.wmp.settings.volume = nieuwVolume
 
-            RaiseEvent AnderVolume(Me, New NieuwVolumeEventArgs(bal))
+            RaiseEvent AnderVolume(Me, New NieuwVolumeEventArgs(nieuwVolume))
 
         End Set
 
@@ -650,10 +650,10 @@ Public Class clPlayer
     Private Sub wmp_PlayStateChange(ByVal sender As Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles wmp.PlayStateChange
 
         If Me.wmp.playState = WMPPlayState.wmppsMediaEnded Then
-            ' Functie clears _vol, so the flag must be set after the call, not before.
+            ' Functie clears _volgendeAfspelen, so the flag must be set after the call, not before.
             If plst.Gebruik = True And KanVolgende = True Then
                 Me.Functie(Commandos.Volgende)
-                _vol = True
+                _volgendeAfspelen = True
             End If
             ' The status is cleared on end and stop, but not on pause.
             _msn.wisMuziekInfo()
@@ -666,7 +666,7 @@ Public Class clPlayer
 
     End Sub
     Private Sub tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tm.Tick
-        If Me.wmp.playState <> WMPPlayState.wmppsPlaying AndAlso _vol = True AndAlso plst.Gebruik = True Then
+        If Me.wmp.playState <> WMPPlayState.wmppsPlaying AndAlso _volgendeAfspelen = True AndAlso plst.Gebruik = True Then
             Me.Functie(Commandos.Afspelen)
         End If
 
