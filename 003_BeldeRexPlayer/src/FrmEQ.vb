@@ -18,7 +18,7 @@ Public Class FrmEQ
 #Region "Variabelen"
     Private WithEvents tl As Languages
     Private WithEvents wmp As clPlayer
-    Private WithEvents abn As BeldeRex.Settings.Setting = My.Application.instel("vba", False)
+    Private WithEvents vba As BeldeRex.Settings.Setting = My.Application.instel("vba", False)
 #End Region
 
 #Region "Methodes"
@@ -39,8 +39,8 @@ Public Class FrmEQ
         Me.HSVol.Value = Me.wmp.Volume
 
         Me.FBReset.Language = Me.tl
-        ' Overrides the designer's TopMost = True. abn_SettingChanged keeps it in step afterwards.
-        Me.TopMost = Me.abn.GetBoolean
+        ' Overrides the designer's TopMost = True. vba_SettingChanged keeps it in step afterwards.
+        Me.TopMost = Me.vba.GetBoolean
     End Sub
 
     Private Sub UpdateInfoTekst()
@@ -100,8 +100,8 @@ Public Class FrmEQ
         Me.wmp.Balans = 0
     End Sub
 
-    Private Sub abn_SettingChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles abn.SettingChanged
-        Me.TopMost = Me.abn.GetBoolean
+    Private Sub vba_SettingChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles vba.SettingChanged
+        Me.TopMost = Me.vba.GetBoolean
     End Sub
 
     Private Sub tl_NewFile(ByVal sender As Object, ByVal e As BeldeRex.Events.NewLanguageEventArgs) Handles tl.NewFile

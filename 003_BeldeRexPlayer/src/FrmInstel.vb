@@ -237,7 +237,7 @@ Public Class FrmInstel
         Try
 
             Dim re As New Settings.RegistryEditor
-            Dim _pad As String = "AudioCD\shell\play\command"
+            Dim cdCommando As String = "AudioCD\shell\play\command"
 
             re.Type = Settings.RegistryType.ClassesRoot
 
@@ -245,16 +245,16 @@ Public Class FrmInstel
                 ' The current default command is read before it is overwritten and kept in
                 ' "mse_back". Swapping these steps would lose the previous handler. While already
                 ' linked, the default is the player's own command and the backup stays.
-                Dim backup As String = CStr(re.GetSetting(_pad, "", String.Empty))
-                If backup <> cdsppad Then re.SaveSetting(_pad, "mse_back", backup)
-                re.SaveSetting(_pad, "", cdsppad)
+                Dim backup As String = CStr(re.GetSetting(cdCommando, "", String.Empty))
+                If backup <> cdsppad Then re.SaveSetting(cdCommando, "mse_back", backup)
+                re.SaveSetting(cdCommando, "", cdsppad)
             Else
                 ' Restores the command saved in "mse_back" when linking, then removes the backup
                 ' value. Without a backup the player was never linked and nothing changes.
-                Dim backup As Object = re.GetSetting(_pad, "mse_back", Nothing)
+                Dim backup As Object = re.GetSetting(cdCommando, "mse_back", Nothing)
                 If backup IsNot Nothing Then
-                    re.SaveSetting(_pad, "", CStr(backup))
-                    re.RemoveSetting(_pad, "", "mse_back", False)
+                    re.SaveSetting(cdCommando, "", CStr(backup))
+                    re.RemoveSetting(cdCommando, "", "mse_back", False)
                 End If
             End If
 
@@ -288,9 +288,9 @@ Public Class FrmInstel
     Private Sub knpWUG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles knpWUG.Click
         If MessageBox.Show(tl.Value("wisurlg"), My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             ' File.Delete does not throw when the history file is absent.
-            Dim mydoc As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\BeldeRex\Player"
-            Dim ges As String = mydoc + "\" + "ges.renvobex"
-            IO.File.Delete(ges)
+            Dim instelMap As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\BeldeRex\Player"
+            Dim geschiedenisBestand As String = instelMap + "\" + "ges.renvobex"
+            IO.File.Delete(geschiedenisBestand)
         End If
     End Sub
 

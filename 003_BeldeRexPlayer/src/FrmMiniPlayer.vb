@@ -10,7 +10,7 @@ Imports BeldeRex.Player.Engine
 Public Class FrmMiniPlayer
     Private WithEvents wmp As clPlayer
     Private host As FRMPlayer
-    Private _r_wg As Boolean = False
+    Private _resterendeTijd As Boolean = False
     Private WithEvents tl As MLI.Languages
 
     Public Sub New(ByVal wmp As clPlayer, ByVal host As FRMPlayer, ByVal tl As MLI.Languages)
@@ -62,8 +62,8 @@ Public Class FrmMiniPlayer
         Else
             TSBAfspPauze.Enabled = True
         End If
-        ' _r_wg is toggled by clicking the time label. The "-" marks remaining time.
-        If _r_wg Then
+        ' _resterendeTijd is toggled by clicking the time label. The "-" marks remaining time.
+        If _resterendeTijd Then
             TSLTijd.Text = "-" & wmp.TijdOver()
         Else
             TSLTijd.Text = wmp.HuidigePositieString
@@ -121,7 +121,7 @@ Public Class FrmMiniPlayer
     End Sub
 
     Private Sub TSLTijd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSLTijd.Click
-        _r_wg = Not _r_wg
+        _resterendeTijd = Not _resterendeTijd
     End Sub
 
     Private Sub TSBVolume_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBVolume.Click

@@ -29,6 +29,6 @@ Public Class FrmOver
 
 
     Private Sub LnlRENVOBEX_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LnlRENVOBEX.LinkClicked
-        Process.Start("http://vendor.example/")
+        Process.Start(My.Application.mseweb)
     End Sub
 End Class

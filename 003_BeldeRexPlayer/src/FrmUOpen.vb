@@ -3,34 +3,34 @@ Public Class FrmUOpen
     Friend OFD As New OpenFileDialog
     Public Shared Function OpenURL(ByVal hoofdform As IWin32Window, ByVal tl As MLI.Languages) As String
         Try
-            Using mainForm As New FrmUOpen, bladerDialoog As OpenFileDialog = mainForm.OFD
+            Using venster As New FrmUOpen, bladerDialoog As OpenFileDialog = venster.OFD
                 Dim mPFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\BeldeRex\Player"
-                Dim files As String = mPFolder & "\ges.renvobex"
-                If File.Exists(files) Then
-                    Dim r As New StreamReader(files)
+                Dim geschiedenisBestand As String = mPFolder & "\ges.renvobex"
+                If File.Exists(geschiedenisBestand) Then
+                    Dim r As New StreamReader(geschiedenisBestand)
                     While Not r.EndOfStream()
-                        mainForm.cmbBladeren.Items.Add(r.ReadLine)
+                        venster.cmbBladeren.Items.Add(r.ReadLine)
                     End While
                     r.Close()
                 End If
 
                 ' This also sets the browse filter, so it must run before ShowDialog.
-                mainForm.ZetTaal(tl)
+                venster.ZetTaal(tl)
 
-                Dim dr As DialogResult = mainForm.ShowDialog(hoofdform)
+                Dim dr As DialogResult = venster.ShowDialog(hoofdform)
 
                 If dr = DialogResult.OK Then
                     'Bestand opslaan!
                     ' A history that cannot be written does not undo the confirmed choice.
                     Try
-                        Dim w As New StreamWriter(files)
-                        For Each str As Object In mainForm.cmbBladeren.Items
+                        Dim w As New StreamWriter(geschiedenisBestand)
+                        For Each str As Object In venster.cmbBladeren.Items
                             w.WriteLine(str)
                         Next
                         w.Close()
                     Catch
                     End Try
-                    Return mainForm.cmbBladeren.Text
+                    Return venster.cmbBladeren.Text
                 Else
                     Return ""
                 End If
@@ -88,6 +88,6 @@ Public Class FrmUOpen
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Process.Start("http://vendor.example/")
+        Process.Start(My.Application.mseweb)
     End Sub
 End Class

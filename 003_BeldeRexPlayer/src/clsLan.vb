@@ -6,8 +6,8 @@ Imports System.Net
 Public Class clsLan
     Public Event Commando(ByVal cmd As functies)
     Private WithEvents _server As Lan.TCPServer
-    Dim _iport As Integer = 8974
-    Dim _eip As IPAddress
+    Dim _poort As Integer = 8974
+    Dim _eigenIP As IPAddress
     ''' <summary>
     ''' Values start at 1.
     ''' </summary>
@@ -31,7 +31,7 @@ Public Class clsLan
     End Property
     Public ReadOnly Property ServerIP() As String
         Get
-            Return _eip.ToString
+            Return _eigenIP.ToString
         End Get
     End Property
     ''' <summary>
@@ -40,17 +40,17 @@ Public Class clsLan
     ''' </summary>
     Public Sub SetIp(ByVal eigenIP As IPAddress)
         My.Application.instel.PutItem("sHost", eigenIP.ToString)
-        _eip = eigenIP
+        _eigenIP = eigenIP
     End Sub
     Public Sub StartServer()
 
         Try
             ' A missing or unparsable "sHost" throws here, so the server never starts and IsActief
             ' stays False.
-            _eip = IPAddress.Parse(My.Application.instel("sHost", "").GetString)
-            _server = New Lan.TCPServer(_eip, _iport)
+            _eigenIP = IPAddress.Parse(My.Application.instel("sHost", "").GetString)
+            _server = New Lan.TCPServer(_eigenIP, _poort)
             _server.Start()
-            My.Application.instel.PutItem("sHost", _eip.ToString)
+            My.Application.instel.PutItem("sHost", _eigenIP.ToString)
         Catch ex As Exception
         End Try
     End Sub
@@ -60,27 +60,27 @@ Public Class clsLan
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub KrijgCommando(ByVal _ot As String)
-        Dim _cmd As functies
-        If _ot.StartsWith("/msepl:") Then
+    Private Sub KrijgCommando(ByVal tekst As String)
+        Dim cmd As functies
+        If tekst.StartsWith("/msepl:") Then
             ' The seven characters removed are the "/msepl:" prefix. Matching uses StartsWith, so
             ' trailing text after a command name is ignored.
-            Dim _s As String = _ot.Remove(0, 7)
-            If _s.StartsWith("afspelen") Then
-                _cmd = functies.afspelen
-            ElseIf _s.StartsWith("pauze") Then
-                _cmd = functies.pauze
-            ElseIf _s.StartsWith("stop") Then
-                _cmd = functies.[stop]
-            ElseIf _s.StartsWith("vorige") Then
-                _cmd = functies.vorige
-            ElseIf _s.StartsWith("volgende") Then
-                _cmd = functies.volgende
+            Dim opdracht As String = tekst.Remove(0, 7)
+            If opdracht.StartsWith("afspelen") Then
+                cmd = functies.afspelen
+            ElseIf opdracht.StartsWith("pauze") Then
+                cmd = functies.pauze
+            ElseIf opdracht.StartsWith("stop") Then
+                cmd = functies.[stop]
+            ElseIf opdracht.StartsWith("vorige") Then
+                cmd = functies.vorige
+            ElseIf opdracht.StartsWith("volgende") Then
+                cmd = functies.volgende
             Else
                 'do nothing
                 Exit Sub
             End If
-            RaiseEvent Commando(_cmd)
+            RaiseEvent Commando(cmd)
         End If
     End Sub
     Private Sub _server_DataOntvangen(ByVal sender As Object, ByVal e As BeldeRex.Lan.Events.InformatieOntvangenEventArgs) Handles _server.DataOntvangen

@@ -91,14 +91,14 @@ Namespace My
             Dim k As New RegistryEditor(RegistryType.ClassesRoot)
             Try
 
-                Dim _as As String = "AudioCD\shell\play\command"
+                Dim cdCommando As String = "AudioCD\shell\play\command"
                 ' Writes the value kept under "mse_back" back as the default value of the CD
                 ' play command, then removes that backup value. Without a backup the player was
                 ' never linked and the command stays.
-                Dim _kis As Object = k.GetSetting(_as, "mse_back", Nothing)
-                If _kis IsNot Nothing Then
-                    k.SaveSetting(_as, "", CType(_kis, String))
-                    k.RemoveSetting(_as, "", "mse_back", False)
+                Dim backup As Object = k.GetSetting(cdCommando, "mse_back", Nothing)
+                If backup IsNot Nothing Then
+                    k.SaveSetting(cdCommando, "", CType(backup, String))
+                    k.RemoveSetting(cdCommando, "", "mse_back", False)
                 End If
             Catch ex As Exception
 

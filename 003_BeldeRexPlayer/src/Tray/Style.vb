@@ -10,20 +10,20 @@ Public Class style
     Private _pad As String = My.Application.Info.DirectoryPath & "\Styles"
     Private _il As System.Windows.Forms.ImageList
     Private _data As New Collections.ObjectModel.Collection(Of String)
-    Private _best As New Collections.ObjectModel.Collection(Of String)
+    Private _bestanden As New Collections.ObjectModel.Collection(Of String)
     Private _naam As String = ""
-    Private _tl As String = ""
+    Private _taal As String = ""
     Private _mappen As Collections.ObjectModel.Collection(Of String)
 
     Public Event NieuweStijl(ByVal sender As Object, ByVal e As NieuweStijlEventArgs)
 
     Public Sub New(ByVal il As System.Windows.Forms.ImageList, ByVal tl As String)
-        _il = il : _tl = tl
+        _il = il : _taal = tl
         Inlezen()
         LaadImages("zwart")
     End Sub
     Public Sub New(ByVal il As System.Windows.Forms.ImageList, ByVal tl As String, ByVal stijl As String)
-        _il = il : _tl = tl
+        _il = il : _taal = tl
         Inlezen()
         LaadImages(stijl)
     End Sub
@@ -59,13 +59,13 @@ Public Class style
 
                 Dim s(1) As String
                 While sr.EndOfStream = False
-                    Dim g As String = sr.ReadLine()
+                    Dim regel As String = sr.ReadLine()
                     ' Each line is key;value. A key starting with nm names the style in the
-                    ' language whose code ends the key: with _tl "en", the line "nmen;Black" sets
+                    ' language whose code ends the key: with _taal "en", the line "nmen;Black" sets
                     ' the name to Black.
-                    s = Split(g, ";")
+                    s = Split(regel, ";")
                     Select Case Left(LCase(s(0)), 2)
-                        Case "nm" : If Right(LCase(s(0)), _tl.Length) = _tl Then heet = s(1)
+                        Case "nm" : If Right(LCase(s(0)), _taal.Length) = _taal Then heet = s(1)
                         Case Else
                             Select Case s(0)
                                 Case "aut" : aut = s(1)
@@ -92,7 +92,7 @@ Public Class style
     End Property
 
     Public Sub ZetTaal(ByVal tl As String)
-        _tl = tl
+        _taal = tl
     End Sub
     ''' <summary>
     ''' index is a position in the folder list from the last scan.
@@ -112,15 +112,15 @@ Public Class style
             Dim sr As New IO.StreamReader(bestand)
             _naam = ""
             _data.Clear()
-            _best.Clear()
+            _bestanden.Clear()
             Dim s(1) As String
             While sr.EndOfStream = False
-                Dim g As String = sr.ReadLine()
-                s = Split(g, ";")
+                Dim regel As String = sr.ReadLine()
+                s = Split(regel, ";")
                 ' A line without a semicolon, such as a blank line, holds no key and value.
                 If s.Length < 2 Then Continue While
                 Select Case Left(LCase(s(0)), 2)
-                    Case "nm" : If Right(LCase(s(0)), _tl.Length) = _tl Then _naam = s(1)
+                    Case "nm" : If Right(LCase(s(0)), _taal.Length) = _taal Then _naam = s(1)
                     Case Else
                         Select Case s(0)
                             ' Every key other than nm*, aut and cop names an image, stored
@@ -128,7 +128,7 @@ Public Class style
                             Case "aut", "cop"
                             Case Else
                                 _data.Add(LCase(s(0)))
-                                _best.Add(map & "\" & s(1))
+                                _bestanden.Add(map & "\" & s(1))
                         End Select
                 End Select
             End While
@@ -147,11 +147,11 @@ Public Class style
     ''' </summary>
     Private Sub OpenAfbeeldingen()
         _il.Images.Clear()
-        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("play")))))
-        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("pause")))))
-        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("stop")))))
-        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("next")))))
-        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_best(_data.IndexOf("prev")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_bestanden(_data.IndexOf("play")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_bestanden(_data.IndexOf("pause")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_bestanden(_data.IndexOf("stop")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_bestanden(_data.IndexOf("next")))))
+        _il.Images.Add(Image.FromStream(IO.File.OpenRead(_bestanden(_data.IndexOf("prev")))))
     End Sub
 End Class
 Public Class StijlBestaadNietExceptie : Inherits Exception : End Class
