@@ -40,11 +40,11 @@ namespace BeldeRex.Controls
             if (ClientRectangle.Width == 0 || ClientRectangle.Height == 0)
                 return;
             LinearGradientBrush backbrush = new LinearGradientBrush(ClientRectangle, _barColor1, _barColor2, _gradientMode);
-            Rectangle _Trect = new Rectangle(0, 0, ClientSize.Width, ClientSize.Height);
+            Rectangle barRect = new Rectangle(0, 0, ClientSize.Width, ClientSize.Height);
 
             if (_gradientMode == LinearGradientMode.Vertical)
             {
-                g.FillRectangle(backbrush, _Trect);
+                g.FillRectangle(backbrush, barRect);
                 // The origin moves near the bottom, 10 px left of centre, and the 270° rotation
                 // makes the text read bottom to top. A 30x200 bar gets its origin at (5, 190).
                 g.TranslateTransform(Convert.ToSingle(Width / 2 - 10), Height - 10);
@@ -57,7 +57,7 @@ namespace BeldeRex.Controls
             }
             else if (_gradientMode == LinearGradientMode.Horizontal)
             {
-                g.FillRectangle(backbrush, _Trect);
+                g.FillRectangle(backbrush, barRect);
                 // The horizontal caption starts 5 px from the left, with its top at Height / 2 -
                 // 10. Height 30 gives Y = 5.
                 g.TranslateTransform(5, Convert.ToSingle(Height / 2 - 10));
@@ -83,14 +83,14 @@ namespace BeldeRex.Controls
             {
                 // Both sizes are saved first, because assigning Width before Height would
                 // otherwise lose the old width.
-                DockStyle current_dock_style = base.Dock;
+                DockStyle currentDockStyle = base.Dock;
                 int savedWidth = Width;
                 int savedHeight = Height;
                 switch (value)
                 {
                     case DockStyle.Left:
                     case DockStyle.Right:
-                        if (current_dock_style == DockStyle.Top || current_dock_style == DockStyle.Bottom)
+                        if (currentDockStyle == DockStyle.Top || currentDockStyle == DockStyle.Bottom)
                         {
                             Width = savedHeight;
                             Height = savedWidth;
@@ -100,7 +100,7 @@ namespace BeldeRex.Controls
                         break;
                     case DockStyle.Top:
                     case DockStyle.Bottom:
-                        if (current_dock_style == DockStyle.Left || current_dock_style == DockStyle.Right)
+                        if (currentDockStyle == DockStyle.Left || currentDockStyle == DockStyle.Right)
                         {
                             Width = savedHeight;
                             Height = savedWidth;

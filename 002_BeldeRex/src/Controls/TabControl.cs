@@ -17,11 +17,8 @@ namespace BeldeRex.Controls
 		/// </summary>
 		private int _focusedTabIndex;
 		private Collection<TabPage> _lockedTabs = new Collection<TabPage>();
-		private EventHandler<TabClickEventArgs> _tabClick;
 		private Point dragStartPos = Point.Empty;
-		private EventHandler<CountEventArgs> _tabAmountChanged;
 		private ContextMenuStrip _contextMenuStrip;
-		private EventHandler<TabMovedEventArgs> _tabMoved;
 	
 		
 		
@@ -37,56 +34,15 @@ namespace BeldeRex.Controls
 		/// <summary>
 		/// Occurs when the tab is clicked
 		/// </summary>
-		public event EventHandler<TabClickEventArgs> TabClick
-		{
-			// Synchronized locks on this instance, so concurrent adds and removes cannot lose a
-			// handler.
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			add
-			{
-				_tabClick = (EventHandler<TabClickEventArgs>)System.Delegate.Combine(_tabClick, value);
-			}
-			
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			remove
-			{
-				_tabClick = (EventHandler<TabClickEventArgs>)System.Delegate.Remove(_tabClick, value);
-			}
-		}
+		public event EventHandler<TabClickEventArgs> TabClick;
 		/// <summary>
 		/// Occurs when a tab is added or removed
 		/// </summary>
-		public event EventHandler<CountEventArgs> TabAmountChanged
-		{
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			add
-			{
-				_tabAmountChanged = (EventHandler<CountEventArgs>)System.Delegate.Combine(_tabAmountChanged, value);
-			}
-			
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			remove
-			{
-				_tabAmountChanged = (EventHandler<CountEventArgs>)System.Delegate.Remove(_tabAmountChanged, value);
-			}
-		}
+		public event EventHandler<CountEventArgs> TabAmountChanged;
 		/// <summary>
 		/// Occurs when tabs are moved about on the control
 		/// </summary>
-		public event EventHandler<TabMovedEventArgs> TabMoved
-		{
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			add
-			{
-				_tabMoved = (EventHandler<TabMovedEventArgs>)System.Delegate.Combine(_tabMoved, value);
-			}
-			
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			remove
-			{
-				_tabMoved = (EventHandler<TabMovedEventArgs>)System.Delegate.Remove(_tabMoved, value);
-			}
-		}
+		public event EventHandler<TabMovedEventArgs> TabMoved;
 		
 				
 		//Properties
@@ -308,26 +264,26 @@ namespace BeldeRex.Controls
 				_contextMenuStrip.Show(this, e.Location);
 			}
 			
-			if(_tabClick != null)
+			if(TabClick != null)
 			{
 				// If the press missed every tab, the reported index is the previous _focusedTabIndex.
-				_tabClick(sender, new TabClickEventArgs(e.Button, e.Clicks, e.X, e.Y, _focusedTabIndex));
+				TabClick(sender, new TabClickEventArgs(e.Button, e.Clicks, e.X, e.Y, _focusedTabIndex));
 			}
 		}
 		
 		private void TabControl_ControlAdded(object sender, System.Windows.Forms.ControlEventArgs e)
 		{
-			if(_tabAmountChanged != null)
+			if(TabAmountChanged != null)
 			{
-				_tabAmountChanged(sender, new CountEventArgs(base.TabPages.Count));
+				TabAmountChanged(sender, new CountEventArgs(base.TabPages.Count));
 			}
 		}
 		
 		private void TabControl_ControlRemoved(object sender, System.Windows.Forms.ControlEventArgs e)
 		{
-			if(_tabAmountChanged != null)
+			if(TabAmountChanged != null)
 			{
-				_tabAmountChanged(sender, new CountEventArgs(base.TabPages.Count - 1));
+				TabAmountChanged(sender, new CountEventArgs(base.TabPages.Count - 1));
 			}
 			
 			// Keeps the locked collection limited to pages still on the control.
@@ -371,8 +327,8 @@ namespace BeldeRex.Controls
 			if(e.Data.GetDataPresent(typeof(TabPage)))
 			{
 				e.Effect = DragDropEffects.Move;
-				TabPage wsender = (TabPage)e.Data.GetData(typeof(TabPage));
-				if((object)lTab != (object)wsender)
+				TabPage draggedTab = (TabPage)e.Data.GetData(typeof(TabPage));
+				if(lTab != draggedTab)
 				{
 					Rectangle lBounds = GetTabRect(this.TabPages.IndexOf(lTab));
 					// Shrinks the tab by 3 pixels on each side, so a 100x20 tab accepts drops only
@@ -381,8 +337,8 @@ namespace BeldeRex.Controls
 					lBounds.Inflate(-3, -3);
 					if(lBounds.Contains(this.PointToClient(new Point(e.X, e.Y))))
 					{
-						this.moveTabs(wsender, lTab);
-						this.SelectedTab = wsender;
+						this.moveTabs(draggedTab, lTab);
+						this.SelectedTab = draggedTab;
 					}
 				}
 				
@@ -447,10 +403,10 @@ namespace BeldeRex.Controls
 			this.TabPages.Remove(tp1);
 			this.TabPages.Insert(newIndex, tp1);
 			
-			if(this._tabMoved != null)
+			if(this.TabMoved != null)
 			{
 				// Reports tp1's index before the move and the index it now holds.
-				this._tabMoved(this, new TabMovedEventArgs(oldIndex, newIndex));
+				this.TabMoved(this, new TabMovedEventArgs(oldIndex, newIndex));
 			}
 		}
 	}

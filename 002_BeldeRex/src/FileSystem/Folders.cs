@@ -20,7 +20,7 @@ namespace BeldeRex.FileSystem
 
         private ArrayList _folders;
 
-        private Thread trd;
+        private Thread _thread;
         #region "Properties"
 
         /// <summary>
@@ -69,7 +69,7 @@ namespace BeldeRex.FileSystem
             get
             {
                 // Throws if Start was never called.
-                return trd.ThreadState;
+                return _thread.ThreadState;
             }
         }
         public string Path
@@ -96,8 +96,8 @@ namespace BeldeRex.FileSystem
                 //Test when the path is invalid.
                 Directory.GetFiles(this.Path);
                 //Start thread
-                trd = new Thread(new ThreadStart(Read));
-                trd.Start();
+                _thread = new Thread(new ThreadStart(Read));
+                _thread.Start();
             }
             catch (Exception ex)
             {
@@ -182,10 +182,10 @@ namespace BeldeRex.FileSystem
         #endregion
         public void Dispose()
         {
-            if (trd != null)
+            if (_thread != null)
             {
                 // Aborts a search still running; a stopped thread is not affected.
-                trd.Abort();
+                _thread.Abort();
             }
         }
     }

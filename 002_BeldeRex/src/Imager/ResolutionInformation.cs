@@ -24,13 +24,13 @@ namespace BeldeRex.Imager
         {
             int vertical;
             int horizontal;
-            string _res;
+            string resolution;
 
             vertical = Screen.PrimaryScreen.Bounds.Height;
             horizontal = Screen.PrimaryScreen.Bounds.Width;
             // The format is width x height, for example "1920x1080".
-            _res = Convert.ToString(horizontal) + "x" + Convert.ToString(vertical);
-            return _res;
+            resolution = Convert.ToString(horizontal) + "x" + Convert.ToString(vertical);
+            return resolution;
         }
 
         private string ImageResolution()
@@ -39,10 +39,10 @@ namespace BeldeRex.Imager
             {
                 int vertical = _img.Height;
                 int horizontal = _img.Width;
-                string _res;
+                string resolution;
 
-                _res = Convert.ToString(horizontal) + "x" + Convert.ToString(vertical);
-                return _res;
+                resolution = Convert.ToString(horizontal) + "x" + Convert.ToString(vertical);
+                return resolution;
             }
 
             // Without an image the result is "".
