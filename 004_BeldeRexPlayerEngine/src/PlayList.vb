@@ -27,10 +27,10 @@ Public Class PlayList
 
     Private _ind As Integer = -1 'index waarop momenteel gespeeld wordt
     Private _sind As Integer = -1 ' Geselecteerde index
-    Private _gebr As Boolean 'Is playlist in gebruik
-    Private _best As String 'bestand van playlist
-    Private _shuf As Boolean = False 'is shuffle aan of uit?
-    Private _onb As String = "n/a"
+    Private _gebruik As Boolean 'Is playlist in gebruik
+    Private _bestand As String 'bestand van playlist
+    Private _shuffle As Boolean = False 'is shuffle aan of uit?
+    Private _onbekend As String = "n/a"
 
     Public Event AnderItem(ByVal sender As Object, ByVal e As AnderNummerEventArgs)
     Public Event EindVanLijst(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -64,9 +64,9 @@ Public Class PlayList
         End Get
         Set(ByVal value As Integer)
             Dim vorige As Integer = _ind
-            Dim isShuffle As Boolean = _shuf
+            Dim isShuffle As Boolean = _shuffle
             _ind = value
-            _shuf = False
+            _shuffle = False
             RaiseEvent ShuffleVeranderd(Me, New NieuwGebruikEventArgs(False, isShuffle))
             RaiseEvent AnderItem(Me, New AnderNummerEventArgs(SelectieWaarde, vorige, _ind))
         End Set
@@ -107,9 +107,9 @@ Public Class PlayList
 
     Public ReadOnly Property KanVolgende() As Boolean
         Get
-            If Not _gebr Then Return False
+            If Not _gebruik Then Return False
             ' In shuffle mode there is a next track until every track is in the played set.
-            If _shuf Then
+            If _shuffle Then
                 If _bestanden.Except(_shuffle_gespeeld).Any() Then Return True
             Else
                 If Not (_ind = _bestanden.Count - 1) Then Return True
@@ -120,9 +120,9 @@ Public Class PlayList
 
     Public ReadOnly Property KanVorige() As Boolean
         Get
-            If Not _gebr Then Return False
+            If Not _gebruik Then Return False
             ' Shuffle keeps no history, so going back is never possible.
-            If _shuf Then Return False
+            If _shuffle Then Return False
             If _ind <= 0 Then Return False
             Return True
         End Get
@@ -145,7 +145,7 @@ Public Class PlayList
     End Function
 
     Public Sub ZetOnbekend(ByVal onb As String)
-        _onb = onb
+        _onbekend = onb
     End Sub
 
     ''' <summary>
@@ -176,8 +176,8 @@ Public Class PlayList
                         tit2 = Left(tit2, tit2.IndexOf("."))
                         tit = tit2
                     End If
-                    If art.Length = 0 Then art = _onb
-                    If alb.Length = 0 Then alb = _onb
+                    If art.Length = 0 Then art = _onbekend
+                    If alb.Length = 0 Then alb = _onbekend
                     'Fill Listview:
                     If _leesTitel = True Then _liItem.Text = tit
                     If _leesArtiest = True Then _liItem.SubItems.Add(art)
@@ -294,7 +294,7 @@ Public Class PlayList
             _bestanden.Add(reader.ReadLine)
         End While
         reader.Close()
-        _best = bestand
+        _bestand = bestand
     End Sub
     Public Sub PlayListOpslaan(ByVal bestand As String)
         ' Overwrites an existing file.
@@ -303,20 +303,20 @@ Public Class PlayList
             writer.WriteLine(_bestanden(i))
         Next
         writer.Close()
-        _best = bestand
+        _bestand = bestand
     End Sub
     Public Sub NieuwePlaylist()
         _bestanden.Clear()
         ' Nothing plays yet in the new list, and shuffle starts over.
         _ind = -1
         _shuffle_gespeeld.Clear()
-        _best = ""
+        _bestand = ""
         RaiseEvent PlayListVeranderd(Me, New EventArgs)
     End Sub
 
     Public Function Volgende() As String
         Dim _vorig As Integer = _ind
-        If _shuf Then
+        If _shuffle Then
             Dim v As String = ShuffleVolgende()
             RaiseEvent AnderItem(Me, New AnderNummerEventArgs(v, _vorig, _ind))
             Return v
@@ -400,11 +400,11 @@ Public Class PlayList
 
     Public Property Gebruik() As Boolean
         Get
-            Return _gebr
+            Return _gebruik
         End Get
         Set(ByVal value As Boolean)
-            Dim vorig As Boolean = _gebr
-            _gebr = value
+            Dim vorig As Boolean = _gebruik
+            _gebruik = value
             RaiseEvent GebruikVeranderd(Me, New NieuwGebruikEventArgs(value, vorig))
         End Set
     End Property
@@ -469,7 +469,7 @@ Public Class PlayList
             ' set; a path listed twice counts once.
             If _bestanden.Except(_shuffle_gespeeld).Any() Then
                 'Speel een willekeurige track af
-                _shuf = True
+                _shuffle = True
                 Randomize()
                 Dim j As Integer
                 Dim sSel As String
@@ -494,25 +494,25 @@ Public Class PlayList
     End Function
     Public Property Shuffle() As Boolean
         Get
-            Return _shuf
+            Return _shuffle
         End Get
         Set(ByVal value As Boolean)
-            Dim vorig As Boolean = _shuf
+            Dim vorig As Boolean = _shuffle
 
             ' On an empty list nothing changes and no event is raised.
             If _bestanden.Count > 0 Then
-                If Not _gebr Then Gebruik = True 'Playlist opnieuw gebruiken wanneer shuffle aangezet wordt en de playlist was onbruikbaar
+                If Not _gebruik Then Gebruik = True 'Playlist opnieuw gebruiken wanneer shuffle aangezet wordt en de playlist was onbruikbaar
                 'voorkomen dat hij elke keer begint te schudden:
-                If Not (_shuf = value) And value Then
+                If Not (_shuffle = value) And value Then
                     _shuffle_gespeeld.Clear()
                     'raise event
                     Dim _vorige As Integer = _ind
                     Dim _volgende As String = ShuffleVolgende()
                     RaiseEvent AnderItem(Me, New AnderNummerEventArgs(_volgende, _vorige, _ind))
                 Else
-                    If Not value Then _shuf = value
+                    If Not value Then _shuffle = value
                 End If
-                RaiseEvent ShuffleVeranderd(Me, New NieuwGebruikEventArgs(_shuf, vorig))
+                RaiseEvent ShuffleVeranderd(Me, New NieuwGebruikEventArgs(_shuffle, vorig))
             End If
         End Set
     End Property

@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class clInfo
     'Waarden bepalen
-    Private _best As String
+    Private _bestand As String
     ''' <summary>
     ''' This is a plain holder filled by callers. No property validates or converts its value,
     ''' so empty or Nothing strings pass through unchanged.
@@ -22,10 +22,10 @@ Public Class clInfo
     ''' </summary>
     Public Property Bestand() As String
         Get
-            Return _best
+            Return _bestand
         End Get
         Set(ByVal value As String)
-            _best = value
+            _bestand = value
         End Set
     End Property
 

@@ -8,39 +8,39 @@ Namespace Events
         ''' <summary>Verkrijgt de naam van het gewijzigde bestand</summary>
         Public ReadOnly Property Bestand() As String
             Get
-                Return _best
+                Return _bestand
             End Get
         End Property
-        Private _best As String
+        Private _bestand As String
 
         ''' <summary>Verkrijgt de index voor de wijziging</summary>
         Public ReadOnly Property OudeIndex() As Integer
             Get
-                Return _oind
+                Return _oudeIndex
             End Get
         End Property
-        Private _oind As Integer
+        Private _oudeIndex As Integer
 
         ''' <summary>Verkrijgt de index na de wijziging</summary>
         Public ReadOnly Property NieuweIndex() As Integer
             Get
-                Return _nind
+                Return _nieuweIndex
             End Get
         End Property
-        Private _nind As Integer
+        Private _nieuweIndex As Integer
 
         ''' <summary>
         ''' Start een nieuwe instantie van de AnderNummerEventArgs klasse
         ''' </summary>
         ''' <param name="bestand">De naam van het gewijzigde bestand</param>
-        ''' <param name="oind">De originele positie van het gewijzigde bestand</param>
-        ''' <param name="nind">De nieuwe positie van het gewijzigde bestand</param>
-        Public Sub New(ByVal bestand As String, ByVal oind As Integer, ByVal nind As Integer)
+        ''' <param name="oudeIndex">De originele positie van het gewijzigde bestand</param>
+        ''' <param name="nieuweIndex">De nieuwe positie van het gewijzigde bestand</param>
+        Public Sub New(ByVal bestand As String, ByVal oudeIndex As Integer, ByVal nieuweIndex As Integer)
             ' The fields are set only in the constructors, so the arguments cannot change after
             ' the event is raised.
-            _best = bestand
-            _oind = oind
-            _nind = nind
+            _bestand = bestand
+            _oudeIndex = oudeIndex
+            _nieuweIndex = nieuweIndex
         End Sub
 
         ''' <summary>
@@ -48,11 +48,11 @@ Namespace Events
         ''' </summary>
         ''' <param name="bestand">De naam van het gewijzigde bestand</param>
         Public Sub New(ByVal bestand As String)
-            _best = bestand
+            _bestand = bestand
             ' Without positions both indices become -1, which no valid list index can be, so
             ' handlers should test for it before using them as indices.
-            _oind = -1
-            _nind = -1
+            _oudeIndex = -1
+            _nieuweIndex = -1
         End Sub
     End Class
 End Namespace

@@ -5,19 +5,19 @@ Namespace Events
     Public Class AndereSpeelStatusEventArgs
         Inherits EventArgs
 
-        Private _stat As SpeelStatus
+        Private _status As SpeelStatus
 
 #Region " Constructors "
         Public Sub New(ByVal status As SpeelStatus)
             MyBase.New()
-            Me._stat = status
+            Me._status = status
         End Sub
 #End Region
 
 #Region " Eigenschappen "
         Public ReadOnly Property Status() As SpeelStatus
             Get
-                Return Me._stat
+                Return Me._status
             End Get
         End Property
 #End Region

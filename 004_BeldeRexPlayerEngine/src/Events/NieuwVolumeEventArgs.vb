@@ -5,19 +5,19 @@ Namespace Events
     Public Class NieuwVolumeEventArgs
         Inherits EventArgs
 
-        Private _vol As Integer
+        Private _volume As Integer
 
 #Region " Constructors "
-        Public Sub New(ByVal vol As Integer)
+        Public Sub New(ByVal volume As Integer)
             MyBase.New()
-            Me._vol = vol
+            Me._volume = volume
         End Sub
 #End Region
 
 #Region " Eigenschappen "
         Public ReadOnly Property Volume() As Integer
             Get
-                Return Me._vol
+                Return Me._volume
             End Get
         End Property
 #End Region
