@@ -167,8 +167,8 @@ Public Class FrmInstel
         Dim s As Tray.style = _tc.KrijgStijl()
         ' MultiSelect is False, so item 0 is the only selection. Its Tag is passed as the style
         ' name.
-        Dim nstyle As String = CStr(lvStijl.SelectedItems.Item(0).Tag)
-        s.LaadImages(nstyle)
+        Dim nieuweStijl As String = CStr(lvStijl.SelectedItems.Item(0).Tag)
+        s.LaadImages(nieuweStijl)
         ' The list is re-read so it shows the newly loaded style.
         StylesInlezen()
     End Sub
